@@ -150,7 +150,7 @@ Partial Class Form1
         Try
             If My.Settings.ActualizacionAuto Then
 
-                Dim ResultadoActualizarApp As String = BuscarActualizaciones("https://autoupdate.example/DAIS/ESTABLE/" & "dais.log", CTE_VERSION, True)
+                Dim ResultadoActualizarApp As String = BuscarActualizaciones(My.Settings.URLActualizaciones & "dais.log", CTE_VERSION, True)
 
                 ' The download dialog opens for any result other than "up to date" or a changelog
                 ' error. Any exception is swallowed so that startup is never stopped by the update

@@ -171,7 +171,7 @@ Partial Public Class Form1
         lblExamples.Visible = False
     End Sub
 
-    Private Sub chkAlmacenarLog_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkAlmacenarLog_CheckedChanged(sender As Object, e As EventArgs) Handles chkAlmacenarLog.CheckedChanged
         Try
 
             ' Changes made by code to the option controls must not open the file dialog.

@@ -72,9 +72,47 @@ Partial Public Class Form1
 
 #Region "Variables relacionadas con la gestión de datos traídos en varias porciónes"
 
+    ''' <summary>
+    ''' Partes recibidas de los mensajes de varias sentencias, por id secuencial, hasta que llega
+    ''' la última.
+    ''' </summary>
+    Dim mvarPartesTramas As New Dictionary(Of String, List(Of String))
+
 #End Region
 
 #Region "Variables relacionadas con la gestión de datos traídos en varias porciónes"
+
+    ''' <summary>
+    ''' True detiene el bucle de procesado y la lectura de las fuentes.
+    ''' </summary>
+    Dim mvarStopRead As Boolean = False
+
+    ''' <summary>
+    ''' True detiene la exportación en curso (botón STOP).
+    ''' </summary>
+    Dim mvarStopExport As Boolean = False
+
+    ''' <summary>
+    ''' Tramas recibidas en total, y en el segundo en curso (cálculo de tramas por minuto).
+    ''' </summary>
+    Dim mvarContadorTramasTotal As Long = 0
+    Dim mvarContadorTramasMinuto As Long = 0
+
+    Private Delegate Sub Delegate_ProcesarBufferTramas()
+    Private Delegate Sub Delegate_PermitirHabilitarConexion()
+
+    ''' <summary>
+    ''' Una entrada del historial de tramas por minuto: el momento y las tramas de ese segundo.
+    ''' </summary>
+    Public Class DatoTramas
+        Public Momento As Date
+        Public NumTramas As Long
+
+        Public Sub New(MomentoIn As Date, NumTramasIn As Long)
+            Momento = MomentoIn
+            NumTramas = NumTramasIn
+        End Sub
+    End Class
 
 #End Region
 

@@ -468,15 +468,15 @@ Partial Module ModTramaAIS
                         If SID = 1 Then
                             Return ProcesarTrama_MSG_06_MSM_DAC1_FI50_SID1(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_1, POS_MSG_06_MSM_1, AbrirVentana)
                         ElseIf SID = 2 Then
-                            Return ProcesarTrama_MSG_06_MSM_DAC1_FI50_SID2(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_2, POS_MSG_06_MSM_2, AbrirVentana)
+                            Return ProcesarTrama_MSG_06_TELSAREX_DAC1_FI50_SID2(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_2, POS_MSG_06_MSM_2, AbrirVentana)
                         ElseIf SID = 3 Then
-                            Return ProcesarTrama_MSG_06_MSM_DAC1_FI50_SID3(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_3, POS_MSG_06_MSM_3, AbrirVentana)
+                            Return ProcesarTrama_MSG_06_TELSAREX_DAC1_FI50_SID3(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_3, POS_MSG_06_MSM_3, AbrirVentana)
                         ElseIf SID = 0 Then
-                            Return ProcesarTrama_MSG_06_MSM_DAC1_FI50_SID0(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_0, POS_MSG_06_MSM_0, AbrirVentana)
+                            Return ProcesarTrama_MSG_06_TELSAREX_DAC1_FI50_SID0(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_0, POS_MSG_06_MSM_0, AbrirVentana)
                         ElseIf SID = 4 Then
-                            Return ProcesarTrama_MSG_06_MSM_DAC1_FI50_SID4(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_4, POS_MSG_06_MSM_4, AbrirVentana)
+                            Return ProcesarTrama_MSG_06_TELSAREX_DAC1_FI50_SID4(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_4, POS_MSG_06_MSM_4, AbrirVentana)
                         ElseIf SID = 5 Then
-                            Return ProcesarTrama_MSG_06_MSM_DAC1_FI50_SID5(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_5, POS_MSG_06_MSM_5, AbrirVentana)
+                            Return ProcesarTrama_MSG_06_TELSAREX_DAC1_FI50_SID5(nFila, Tipo, strNMEA, strBit, TXT_MSG_06_MSM_5, POS_MSG_06_MSM_5, AbrirVentana)
                         End If
                     ElseIf FI = 60 And DAC = 1 Then
                         If SID = 0 Or SID = 1 Or SID = 255 Then
