@@ -81,6 +81,42 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    Private Sub btnAddMMSI_1_Click(sender As Object, e As EventArgs) Handles btnAddMMSI_1.Click
+        Try
+            ' An invalid entry stays in its box, in red, and nothing is added.
+            If txtAddMMSI_1.Text.Trim() = "" OrElse Not ValidarMMSI(False) Then Exit Sub
+            Dim mmsiTexto As String = txtAddMMSI_1.Text.Trim().PadLeft(9, "0"c)
+            If mmsiTexto.Contains("*") Then
+                mFiltroMMSI.AñadirComodinMMSI(mmsiTexto)
+            Else
+                mFiltroMMSI.AñadirMMSI(mmsiTexto)
+            End If
+            mFiltroMMSI.GuardarEnMySettings()
+            ActualizarListaMMSI()
+            txtAddMMSI_1.Text = ""
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
+    Private Sub btnAddMMSI_2_Click(sender As Object, e As EventArgs) Handles btnAddMMSI_2.Click
+        Try
+            If txtAddMMSI_2.Text.Trim() = "" OrElse txtAddMMSI_3.Text.Trim() = "" OrElse Not ValidarMMSI(True) Then Exit Sub
+            mFiltroMMSI.AñadirRangoMMSI(Long.Parse(txtAddMMSI_2.Text.Trim()), Long.Parse(txtAddMMSI_3.Text.Trim()))
+            mFiltroMMSI.GuardarEnMySettings()
+            ActualizarListaMMSI()
+            txtAddMMSI_2.Text = ""
+            txtAddMMSI_3.Text = ""
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
+    Private Sub pnlWarning_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click, lblWarning.Click, pnlWarning.Click
+        ' lblWarning_TextChanged hides the panel.
+        lblWarning.Text = ""
+    End Sub
+
     Public Function GenerarRango(ByVal numeroInicial As Integer, ByVal numeroFinal As Integer) As String
         Try
             If numeroInicial > numeroFinal Then

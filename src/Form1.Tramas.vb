@@ -13,17 +13,11 @@ Partial Public Class Form1
             mFiltroMMSI.CargarDesdeMySettings()
             ActualizarListaMMSI()
             GenerarBotonesTabAutomaticamente()
+            Sincronizar_Reloj()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
-
-    ''' <summary>
-    ''' Hora UTC actual para las tramas que llegan sin cabecera TelsaRex.
-    ''' </summary>
-    Private Function HoraUTCActual() As Date
-        Return Now.ToUniversalTime
-    End Function
 
     ''' <summary>
     ''' Procesa una entrada de la cola: la sentencia NMEA seguida, si la hubo, de la cabecera

@@ -93,16 +93,15 @@ Partial Module ModTramaAIS
                 End Select
             End If
 
-            ' The off-position flag is read only when the second is 59 or less. When it is not
-            ' read, the cursor does not advance by vPos(14), so the following fields start that
-            ' many bits earlier.
+            ' The off-position flag is read only when the second is 59 or less. The field is in
+            ' the frame either way, so the cursor always advances by vPos(14).
             If vValores(13) <= 59 Then
                 vValores(14) = BitToInt(strBit, lon_acumulada, vPos(14))
-                lon_acumulada = lon_acumulada + vPos(14)
                 vUnidades(14) = IIf(vValores(14) = 0, "On position", "Off position")
             Else
                 vUnidades(14) = "Only valid if UTC second is equal to or below 59"
             End If
+            lon_acumulada = lon_acumulada + vPos(14)
 
             ' The cursor is not moved here, so the PageId and status reads below start at the
             ' first bit of this field; it advances only after them.
