@@ -45,5 +45,49 @@ Public Module Ayudante
         End While
     End Sub
 
+    ''' <summary>
+    ''' Texto AIS de seis bits, rellenado con "@" hasta Caracteres.
+    ''' </summary>
+    Public Function Texto6(Texto As String, Caracteres As Integer) As String
+        Dim Resultado As String = ""
+        For Each c As Char In Texto.PadRight(Caracteres, "@"c)
+            Resultado &= Bits(AscW(c) Mod 64, 6)
+        Next
+        Return Resultado
+    End Function
+
+    ''' <summary>
+    ''' Las sentencias !AIVDM (blindaje, bits de relleno y checksum) que llevan esos bits en
+    ''' NumPartes partes.
+    ''' </summary>
+    Public Function Sentencias(TextoBits As String, Optional NumPartes As Integer = 1, Optional Secuencia As String = "") As String()
+        Dim Relleno As Integer = (6 - TextoBits.Length Mod 6) Mod 6
+        TextoBits &= New String("0"c, Relleno)
+        Dim Payload As String = ""
+        For i As Integer = 0 To TextoBits.Length - 6 Step 6
+            Dim Valor As Integer = Convert.ToInt32(TextoBits.Substring(i, 6), 2) + 48
+            Payload &= ChrW(If(Valor > 87, Valor + 8, Valor))
+        Next
+        Dim Largo As Integer = CInt(Math.Ceiling(Payload.Length / NumPartes))
+        Dim Resultado(NumPartes - 1) As String
+        For i As Integer = 0 To NumPartes - 1
+            Dim Cuerpo As String = "AIVDM," & NumPartes & "," & (i + 1) & "," & Secuencia & ",A," &
+                Payload.Substring(i * Largo, Math.Min(Largo, Payload.Length - i * Largo)) & "," & If(i = NumPartes - 1, Relleno, 0)
+            Resultado(i) = "!" & Cuerpo & "*" & Suma(Cuerpo)
+        Next
+        Return Resultado
+    End Function
+
+    ''' <summary>
+    ''' XOR de los caracteres, en dos dígitos hexadecimales.
+    ''' </summary>
+    Public Function Suma(Texto As String) As String
+        Dim Valor As Integer = 0
+        For Each c As Char In Texto
+            Valor = Valor Xor AscW(c)
+        Next
+        Return Valor.ToString("X2")
+    End Function
+
 End Module
 End Namespace
