@@ -485,7 +485,7 @@ Partial Public Class Form1
     Private Sub Form1_GuardarOpcionesChecksFiltros()
         Try
             If Me.Visible = False Or mvarModificandoOpcionesPorCodigo = True Then Exit Sub
-            My.Settings.OpcionesFiltros = mvarchkMsg6msm & ";" & mvarchkMsg6 & ";" & mvarchkMsg8 & ";" & mvarchkMsg21 & ";" & mvarchkMMSI & ";" & mvarchkMsg6srb & ";" & mvarchkMsg6svm & ";" & mvarchkMsg181924 & ";" & mvarchkMsg12 & ";" & mvarchkMsg6ocean
+            My.Settings.OpcionesFiltros = mvarchkMsg6msm & ";" & mvarchkMsg6 & ";" & mvarchkMsg8 & ";" & mvarchkMsg21 & ";" & mvarchkMsg6srb & ";" & mvarchkMsg6svm & ";" & mvarchkMsg181924 & ";" & mvarchkMsg12 & ";" & mvarchkMsg6ocean
             My.Settings.Save()
         Catch ex As Exception
             Exit Sub

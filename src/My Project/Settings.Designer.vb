@@ -20,6 +20,17 @@ Namespace My
             End Get
         End Property
 
+        ''' <summary>
+        ''' Mono writes a setting that still holds its default as an empty value, so a setting whose
+        ''' default is not empty (URLActualizaciones) would read back empty after the first Save.
+        ''' Assigning each value to itself before saving makes Mono write it as it is (tried here).
+        ''' </summary>
+        Private Sub MySettings_SettingsSaving(sender As Object, e As Global.System.ComponentModel.CancelEventArgs) Handles MyBase.SettingsSaving
+            For Each Propiedad As Global.System.Configuration.SettingsProperty In Me.Properties
+                Me(Propiedad.Name) = Me(Propiedad.Name)
+            Next
+        End Sub
+
         <Global.System.Configuration.UserScopedSettingAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("True")>
         Public Property ActualizacionAuto() As Boolean
