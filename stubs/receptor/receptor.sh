@@ -14,7 +14,8 @@ set -euo pipefail
 # One client's session: socat runs this script again with --serve, stdout being the socket.
 if [ "${1:-}" = "--serve" ]; then
     while IFS= read -r linea || [ -n "$linea" ]; do
-        printf '%s\r\n' "${linea%$'\r'}"
+        # A client that hangs up ends its session quietly.
+        printf '%s\r\n' "${linea%$'\r'}" 2>/dev/null || exit 0
         sleep "$RECEPTOR_PAUSE"
     done < "$RECEPTOR_FILE"
     exit 0

@@ -100,6 +100,8 @@ Public Class DetallesTests
         Assert.Equal("False", Ventana.Recopilar_Informacion_Salida(Ventana.dgvResumen))
         Assert.Equal("", IO.File.ReadAllText(Fichero))
         Campo("mvarStopExport").SetValue(Ventana, False)
+        ' BtnExportar_Click, the export's caller, turns CLEAR back on.
+        Ventana.btnBorrar.Enabled = True
         IO.File.Delete(Fichero)
     End Sub
 

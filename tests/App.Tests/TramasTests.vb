@@ -88,6 +88,12 @@ Public Class TramasTests
         Assert.Equal({"1", "3"}, Ventana.dgvFiltro.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(Form1.COL_IND).Value)).ToArray())
         Assert.Contains(Lineas(5), Ventana.txtEntrada.Text)
         Assert.Equal("Warning: Connection terminated by the server.", Ventana.lblWarning.Text)
+        Assert.Equal("Total: 5", Ventana.lblTramasTotal.Text)
+        Ayudante.Esperar(Function() Ventana.lblTramasMinuto.Text.StartsWith("5 "), 3000)
+        Assert.StartsWith("5 frames/min", Ventana.lblTramasMinuto.Text)
+        ' Un clic en el aviso lo oculta.
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ventana.lblWarning, {EventArgs.Empty})
+        Assert.False(Ventana.pnlWarning.Visible)
     End Sub
 
     <Fact>
@@ -112,12 +118,21 @@ Public Class TramasTests
                 Clic()
             End Sub
         Dim Lineas() As String = {Sentencias(Cabecera(224000003, 18) & New String("0"c, 130))(0), Sentencias(Cabecera(224000004, 18) & New String("0"c, 130))(0)}
+        ' REC: lo recibido se guarda en el fichero elegido.
+        Dim Registro As String = IO.Path.GetTempFileName()
+        Dim Campo = Function(Nombre As String) GetType(Form1).GetField(Nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Campo("mvarRutaFileLog").SetValue(Ventana, Registro)
+        Campo("SAVE_FILE_LOG").SetValue(Ventana, True)
         Dim Puerto As Integer
         Dim Tarea = Servidor(Ventana, Lineas, 2, Puerto, Pausar, Reanudar)
         Conectar(Ventana, Puerto)
         Tarea.Wait(5000)
+        Campo("SAVE_FILE_LOG").SetValue(Ventana, False)
+        Ventana.fDebug.Close()
+        Ventana.fDebug = Nothing
         Assert.Equal(0, FilasEnPausa)
         Assert.Equal(2, Ventana.dgvResumen.Rows.Count)
+        Assert.Equal(Lineas, IO.File.ReadAllLines(Registro))
     End Sub
 
 End Class
