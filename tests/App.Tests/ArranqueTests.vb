@@ -28,7 +28,13 @@ Public Class ArranqueTests
             Next
             Ventana.Close()
         End Using
+        ' Sin filtros guardados se marcan los nueve y se guardan en el orden en que se leen.
         My.Settings.OpcionesFiltros = ""
+        Using Ventana As New Form1
+            Ventana.Show()
+            Assert.Equal(String.Join(";", Enumerable.Repeat("True", 9)), My.Settings.OpcionesFiltros)
+            Ventana.Close()
+        End Using
     End Sub
 
 End Class

@@ -87,10 +87,11 @@ Namespace BraviZa.Tests
             Assert.Contains("Dimension A (to bow)  20", t)
         End Sub
 
+        ' The time stamp is 60 (not available): the off-position bit is still in the frame.
         <Fact>
         Public Sub Msg21_DecodificaNombreTipoYEstado()
             Dim b As String = Bits(21, 6) & Bits(0, 2) & Bits(992240001, 30) & Bits(19, 5) & Texto("PORT ENTRANCE BUOY 1", 20) & Bits(1, 1) &
-                Bits(-Coord(3.75), 28) & Bits(Coord(36.5), 27) & Bits(1, 9) & Bits(2, 9) & Bits(3, 6) & Bits(4, 6) & Bits(7, 4) & Bits(45, 6) & Bits(0, 1) &
+                Bits(-Coord(3.75), 28) & Bits(Coord(36.5), 27) & Bits(1, 9) & Bits(2, 9) & Bits(3, 6) & Bits(4, 6) & Bits(7, 4) & Bits(60, 6) & Bits(0, 1) &
                 Bits(7, 3) & Bits(2, 2) & Bits(1, 2) & Bits(0, 1) & Bits(0, 1) & Bits(1, 1) & Bits(0, 1) & Bits(0, 1) & Texto("NORTH SIDE", 10)
             Assert.Equal(332, b.Length)
             Assert.Equal("", Decodificar(21, b))
