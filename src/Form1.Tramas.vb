@@ -34,6 +34,8 @@ Partial Public Class Form1
                 Cabecera = Mid(TextoIn, PosCabecera + CTE_CABECERA_TELSAREX.Length)
             End If
             Trama = Trama.Trim()
+            ' Una línea de fichero sin sentencia (sin "!") no es una trama.
+            If Trama = "" Then Exit Sub
 
             Mostrar_Recepcion_Delegado(Cabecera & Trama)
 
