@@ -45,14 +45,9 @@ Public Class frmDownload
                 Exit Sub
             End If
 
-            Dim vExtension As String = IO.Path.GetExtension(vFichero)
             SaveFileDialog1.FileName = IO.Path.GetFileName(vFichero)
             SaveFileDialog1.OverwritePrompt = True
-            If vExtension <> "" Then
-                SaveFileDialog1.Filter = UCase(vExtension.Substring(1)) & " Files (*" & vExtension & ")|*" & vExtension & "|All Files (*.*)|*.*"
-            Else
-                SaveFileDialog1.Filter = "All Files (*.*)|*.*"
-            End If
+            SaveFileDialog1.Filter = "All Files (*.*)|*.*"
 
             If SaveFileDialog1.ShowDialog(Me) <> DialogResult.OK Then
                 Exit Sub

@@ -89,5 +89,14 @@ Public Module Ayudante
         Return Valor.ToString("X2")
     End Function
 
+    ''' <summary>
+    ''' Cabecera de 88 bits de un mensaje 6: tipo, repetición 0, origen, secuencia 1, destino,
+    ''' retransmisión 0, reserva 0, DAC y FI.
+    ''' </summary>
+    Public Function Cabecera6(MMSI As Long, DAC As Integer, FI As Integer) As String
+        Return Bits(6, 6) & Bits(0, 2) & Bits(MMSI, 30) & Bits(1, 2) & Bits(2570000, 30) &
+               Bits(0, 1) & Bits(0, 1) & Bits(DAC, 10) & Bits(FI, 6)
+    End Function
+
 End Module
 End Namespace

@@ -23,16 +23,7 @@ Public Class DetallesTests
         For i As Integer = 0 To Anchos.Length - 1
             Texto &= Ayudante.Bits(If(Valores.ContainsKey(i), Valores(i), 0), CInt(Anchos(i)))
         Next
-        Return Texto.PadRight(CInt(Math.Ceiling(Texto.Length / 6)) * 6, "0"c)
-    End Function
-
-    Private Function Sentencia(Bits As String) As String
-        Dim Carga As String = ""
-        For i As Integer = 0 To Bits.Length - 6 Step 6
-            Dim v As Integer = Convert.ToInt32(Bits.Substring(i, 6), 2)
-            Carga &= Chr(If(v < 40, v + 48, v + 56))
-        Next
-        Return "!AIVDM,1,1,,A," & Carga & ",0*00"
+        Return Texto
     End Function
 
     Private Function Ventanas() As List(Of frmInfoTrama)
@@ -47,7 +38,7 @@ Public Class DetallesTests
     Public Sub Ventana_De_Detalles_Muestra_Los_Campos_Y_Oculta_Los_No_Disponibles()
         Ayudante.PrepararFila()
         Try
-            Mostrar_Detalles_Trama(1, 18, Sentencia(Bits18), Bits18, True)
+            Mostrar_Detalles_Trama(1, 18, Sentencias(Bits18)(0), Bits18, True)
             Application.DoEvents()
             Assert.Single(Ventanas())
             Dim f As frmInfoTrama = Ventanas()(0)
@@ -57,12 +48,12 @@ Public Class DetallesTests
             Assert.Contains(Filas(f), Function(r) CStr(r.Cells(1).Value) = (12.3).ToString())
 
             ' Same row again: the window is reused, not a second one opened.
-            Mostrar_Detalles_Trama(1, 18, Sentencia(Bits18), Bits18, True)
+            Mostrar_Detalles_Trama(1, 18, Sentencias(Bits18)(0), Bits18, True)
             Application.DoEvents()
             Assert.Single(Ventanas())
 
             ' Message 8: the wind speed at 127 has no row, the gust at 0 keeps its row.
-            Mostrar_Detalles_Trama(1, 8, Sentencia(Bits8), Bits8, True, 1, 11)
+            Mostrar_Detalles_Trama(1, 8, Sentencias(Bits8)(0), Bits8, True, 1, 11)
             Application.DoEvents()
             f = Ventanas().Single()
             Assert.Equal("MESSAGE 8", f.lblTitulo.Text)
@@ -81,8 +72,8 @@ Public Class DetallesTests
         IO.File.WriteAllText(Fichero, "old content")
         Ventana.dgvResumen.Rows.Clear()
         ' 15 cells in COL_ order; message 18 has no DAC, FI or SID.
-        Ventana.dgvResumen.Rows.Add(1, "2026-12-15 10:00:00", "", "OK", "227006760", "", 18, 1, Nothing, Nothing, Nothing, Sentencia(Bits18), "MSG 18", Bits18, Sentencia(Bits18))
-        Ventana.dgvResumen.Rows.Add(2, "2026-12-15 10:00:01", "", "OK", "227006761", "", 8, 1, 1, 11, Nothing, Sentencia(Bits8), "MSG 8", Bits8, Sentencia(Bits8))
+        Ventana.dgvResumen.Rows.Add(1, "2026-12-15 10:00:00", "", "OK", "227006760", "", 18, 1, Nothing, Nothing, Nothing, Sentencias(Bits18)(0), "MSG 18", Bits18, Sentencias(Bits18)(0))
+        Ventana.dgvResumen.Rows.Add(2, "2026-12-15 10:00:01", "", "OK", "227006761", "", 8, 1, 1, 11, Nothing, Sentencias(Bits8)(0), "MSG 8", Bits8, Sentencias(Bits8)(0))
         Dim Campo = Function(n As String) GetType(Form1).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance)
         Campo("mvarRutaFileExport").SetValue(Ventana, Fichero)
         Campo("mvarStopExport").SetValue(Ventana, False)

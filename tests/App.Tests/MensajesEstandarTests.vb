@@ -14,21 +14,6 @@ Namespace BraviZa.Tests
             Ayudante.PrepararFila()
         End Sub
 
-        ' Unsigned or two's-complement value of the given width, as "0"/"1" text.
-        Private Shared Function Bits(value As Long, width As Integer) As String
-            If value < 0 Then value += (1L << width)
-            Return Convert.ToString(value, 2).PadLeft(width, "0"c)
-        End Function
-
-        ' AIS six-bit text, padded with "@" to nChars characters.
-        Private Shared Function Texto(s As String, nChars As Integer) As String
-            Dim r As String = ""
-            For Each c As Char In s.PadRight(nChars, "@"c)
-                r &= Bits(If(AscW(c) >= 64, AscW(c) - 64, AscW(c)), 6)
-            Next
-            Return r
-        End Function
-
         ' Degrees to 1/10000 minute (divide by 10 for 1/1000 minute).
         Private Shared Function Coord(grados As Double) As Long
             Return CLng(Math.Round(grados * 600000))
@@ -68,10 +53,10 @@ Namespace BraviZa.Tests
         Public Sub Msg19_Y_Msg24_DecodificanNombreYDatosEstaticos()
             Dim b19 As String = Bits(19, 6) & Bits(0, 2) & Bits(224000019, 30) & Bits(0, 8) & Bits(55, 10) & Bits(0, 1) &
                 Bits(-Coord(5.5), 28) & Bits(Coord(43.25), 27) & Bits(900, 12) & Bits(90, 9) & Bits(12, 6) & Bits(0, 4) &
-                Texto("SEA BREEZE", 20) & Bits(37, 8) & Bits(10, 9) & Bits(5, 9) & Bits(2, 6) & Bits(3, 6) & Bits(1, 4) & Bits(0, 1) & Bits(1, 1) & Bits(0, 1) & Bits(0, 4)
-            Dim b24A As String = Bits(24, 6) & Bits(0, 2) & Bits(224000024, 30) & Bits(0, 2) & Texto("NORTH STAR", 20)
-            Dim b24B As String = Bits(24, 6) & Bits(0, 2) & Bits(224000024, 30) & Bits(1, 2) & Bits(70, 8) & Texto("ABC", 3) & Bits(5, 4) &
-                Bits(123456, 20) & Texto("EAB1234", 7) & Bits(20, 9) & Bits(30, 9) & Bits(4, 6) & Bits(5, 6) & Bits(0, 6)
+                Texto6("SEA BREEZE", 20) & Bits(37, 8) & Bits(10, 9) & Bits(5, 9) & Bits(2, 6) & Bits(3, 6) & Bits(1, 4) & Bits(0, 1) & Bits(1, 1) & Bits(0, 1) & Bits(0, 4)
+            Dim b24A As String = Bits(24, 6) & Bits(0, 2) & Bits(224000024, 30) & Bits(0, 2) & Texto6("NORTH STAR", 20)
+            Dim b24B As String = Bits(24, 6) & Bits(0, 2) & Bits(224000024, 30) & Bits(1, 2) & Bits(70, 8) & Texto6("ABC", 3) & Bits(5, 4) &
+                Bits(123456, 20) & Texto6("EAB1234", 7) & Bits(20, 9) & Bits(30, 9) & Bits(4, 6) & Bits(5, 6) & Bits(0, 6)
             Assert.Equal(312, b19.Length) : Assert.Equal(160, b24A.Length) : Assert.Equal(168, b24B.Length)
 
             Assert.Equal("", Decodificar(19, b19))
@@ -90,9 +75,9 @@ Namespace BraviZa.Tests
         ' The time stamp is 60 (not available): the off-position bit is still in the frame.
         <Fact>
         Public Sub Msg21_DecodificaNombreTipoYEstado()
-            Dim b As String = Bits(21, 6) & Bits(0, 2) & Bits(992240001, 30) & Bits(19, 5) & Texto("PORT ENTRANCE BUOY 1", 20) & Bits(1, 1) &
+            Dim b As String = Bits(21, 6) & Bits(0, 2) & Bits(992240001, 30) & Bits(19, 5) & Texto6("PORT ENTRANCE BUOY 1", 20) & Bits(1, 1) &
                 Bits(-Coord(3.75), 28) & Bits(Coord(36.5), 27) & Bits(1, 9) & Bits(2, 9) & Bits(3, 6) & Bits(4, 6) & Bits(7, 4) & Bits(60, 6) & Bits(0, 1) &
-                Bits(7, 3) & Bits(2, 2) & Bits(1, 2) & Bits(0, 1) & Bits(0, 1) & Bits(1, 1) & Bits(0, 1) & Bits(0, 1) & Texto("NORTH SIDE", 10)
+                Bits(7, 3) & Bits(2, 2) & Bits(1, 2) & Bits(0, 1) & Bits(0, 1) & Bits(1, 1) & Bits(0, 1) & Bits(0, 1) & Texto6("NORTH SIDE", 10)
             Assert.Equal(332, b.Length)
             Assert.Equal("", Decodificar(21, b))
             Dim t As String = ModConstantes.mvarTextoCompletoProcesado
@@ -148,7 +133,7 @@ Namespace BraviZa.Tests
             Dim b7 As String = Bits(7, 6) & Bits(0, 2) & Bits(224000007, 30) & Bits(0, 2) & Bits(1111, 30) & Bits(1, 2) &
                 Bits(2222, 30) & Bits(2, 2) & Bits(3333, 30) & Bits(3, 2) & Bits(4444, 30) & Bits(0, 2)
             Dim b12 As String = Bits(12, 6) & Bits(0, 2) & Bits(224000012, 30) & Bits(1, 2) & Bits(224000099, 30) & Bits(0, 1) & Bits(0, 1) &
-                Texto("HELLO WORLD", 11)
+                Texto6("HELLO WORLD", 11)
             Assert.Equal(168, b7.Length)
             Assert.Equal("", Decodificar(7, b7))
             Assert.Equal("", Decodificar(12, b12))

@@ -6,12 +6,10 @@ Namespace BraviZa.Tests
 Public Class MensajesTelsaRexTests
 
     ''' <summary>
-    ''' The 96-bit type-6 header: type 6, repeat 0, source 224123456, sequence 0, destination 0,
-    ''' retransmit 0, spare 0, DAC 1, FI 50 and the 8-bit SID.
+    ''' The 96-bit header: the type-6 header with DAC 1, FI 50, and the 8-bit SID.
     ''' </summary>
     Private Function Cabecera(Sid As Integer) As String
-        Return Bits(6, 6) & Bits(0, 2) & Bits(224123456, 30) & Bits(0, 2) & Bits(0, 30) &
-               Bits(0, 1) & Bits(0, 1) & Bits(1, 10) & Bits(50, 6) & Bits(Sid, 8)
+        Return Cabecera6(224123456, 1, 50) & Bits(Sid, 8)
     End Function
 
     ''' <summary>

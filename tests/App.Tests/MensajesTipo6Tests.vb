@@ -12,22 +12,6 @@ Namespace BraviZa.Tests
     ''' </summary>
     Public Class MensajesTipo6Tests
 
-        ' Unsigned value, or two's complement for a negative one, in exactly width bits.
-        Private Shared Function Bits(value As Long, width As Integer) As String
-            Dim mascara As Long = If(width >= 63, Long.MaxValue, (1L << width) - 1)
-            Return Convert.ToString(value And mascara, 2).PadLeft(width, "0"c)
-        End Function
-
-        ' AIS six-bit text, padded with "@" to width bits.
-        Private Shared Function SeisBits(texto As String, width As Integer) As String
-            Dim sb As New StringBuilder()
-            For Each c As Char In texto.PadRight(width \ 6, "@"c)
-                Dim codigo As Integer = AscW(c)
-                sb.Append(Bits(If(codigo >= 64, codigo - 64, codigo), 6))
-            Next
-            Return sb.ToString()
-        End Function
-
         ' Eight-bit ASCII text.
         Private Shared Function OchoBits(texto As String) As String
             Dim sb As New StringBuilder()
@@ -35,12 +19,6 @@ Namespace BraviZa.Tests
                 sb.Append(Bits(AscW(c), 8))
             Next
             Return sb.ToString()
-        End Function
-
-        ' Type-6 header (88 bits): type 6, repeat 0, source, sequence 1, destination, retransmit 0, spare 0, DAC, FI.
-        Private Shared Function Cabecera6(mmsi As Long, dac As Integer, fi As Integer) As String
-            Return Bits(6, 6) & Bits(0, 2) & Bits(mmsi, 30) & Bits(1, 2) & Bits(2570000, 30) &
-                   Bits(0, 1) & Bits(0, 1) & Bits(dac, 10) & Bits(fi, 6)
         End Function
 
         Private Shared Function Decodificar(trama As String, dac As Integer, fi As Integer, sid As Integer) As String
@@ -136,10 +114,10 @@ Namespace BraviZa.Tests
             sb.Append(Bits(1305000, 28)).Append(Bits(24832500, 27))                 ' 2° 10.5' E, 41° 23.25' N
             sb.Append(Bits(1234, 12)).Append(Bits(90, 9)).Append(Bits(30, 6))       ' COG, heading, time stamp
             sb.Append(Bits(0, 2)).Append("11000001")                                ' regional, eight flags
-            sb.Append(Bits(0, 4)).Append(SeisBits("SVM TEST", 120)).Append(Bits(30, 8))
+            sb.Append(Bits(0, 4)).Append(Texto6("SVM TEST", 20)).Append(Bits(30, 8))
             sb.Append(Bits(10, 9)).Append(Bits(20, 9)).Append(Bits(3, 6)).Append(Bits(4, 6))
-            sb.Append(Bits(1, 4)).Append(SeisBits("ABC", 18)).Append(Bits(2, 4)).Append(Bits(54321, 20))
-            sb.Append(SeisBits("DUA1234", 42))
+            sb.Append(Bits(1, 4)).Append(Texto6("ABC", 3)).Append(Bits(2, 4)).Append(Bits(54321, 20))
+            sb.Append(Texto6("DUA1234", 7))
             Dim trama As String = sb.ToString()
             Assert.Equal(504, trama.Length)
 
