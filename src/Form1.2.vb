@@ -426,6 +426,9 @@ Partial Class Form1
                 ClienteTCP.TimeoutComunicaciones = 20000
 
                 mensajeError = ""
+                ' Cleared before the connection opens: a chunk that arrives while it is still set
+                ' keeps only its first sentence.
+                mvarStopRead = False
                 If ClienteTCP.Conectar(mensajeError) Then
                     My.Settings.OpcionConexion = 2 'TCP
                     My.Settings.CadenaConexionTCP = mvarIPURL & ":" & nudPuertoClienteIP.Value
@@ -435,7 +438,6 @@ Partial Class Form1
                     btnTCPConectar.Text = "CLOSE"
                     btnTCPConectar.BackColor = COLOR_TELSAREX_NARANJA
                     btnTCPConectar.FlatAppearance.BorderSize = 0
-                    mvarStopRead = False
 
                     If IsNothing(Hilo1) OrElse Hilo1.IsAlive = False Then
                         Hilo1 = New Threading.Thread(AddressOf Ejecutar_Bucle_Procesar_Tramas)

@@ -41,6 +41,9 @@ Partial Public Class Form1
                 'abrir puerto
                 If Not SerialPort1.IsOpen Then
 
+                    ' Must be False before the port opens and the thread starts, or extraction
+                    ' would drop the first chunk and the loop would exit at once.
+                    mvarStopRead = False
                     SerialPort1.Open()
 
                     ' Saved only after Open succeeds. 1 matches the rbtnCOM case in
@@ -56,9 +59,6 @@ Partial Public Class Form1
                     lnkRefrescarCOM.Enabled = False
                     btnOpenSerialPort.BackColor = COLOR_TELSAREX_NARANJA
                     btnOpenSerialPort.FlatAppearance.BorderSize = 0
-
-                    ' Must be False before the thread starts, or extraction would exit at once.
-                    mvarStopRead = False
 
                     'creamos el hilo de lectura 1 solo 1
                     If IsNothing(Hilo1) OrElse Not Hilo1.IsAlive Then

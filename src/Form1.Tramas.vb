@@ -100,7 +100,8 @@ Partial Public Class Form1
                         DAC = Extraer_MSG_6_DAC(Bits)
                         FI = Extraer_MSG_6_FI(Bits)
                         Clase = Clase_MSG_6(DAC, FI)
-                        SID = Extraer_MSG_6_SID(Bits, CInt(POS_MSG_06_MSM_0(9)))
+                        ' Only DAC 1 FI 50 and FI 60 carry a SID (Mostrar_Detalles_Trama).
+                        If DAC = 1 AndAlso (FI = 50 OrElse FI = 60) Then SID = Extraer_MSG_6_SID(Bits, CInt(POS_MSG_06_MSM_0(9)))
                     Case 8
                         DAC = Extraer_MSG_8_DAC(Bits)
                         FI = Extraer_MSG_8_FI(Bits)

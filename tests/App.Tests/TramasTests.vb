@@ -51,6 +51,8 @@ Public Class TramasTests
     Public Sub RecibePorTCPFiltraYAvisaDelCierre()
         Dim Ventana As Form1 = Ayudante.Formulario()
         Ventana.btnBorrar.PerformClick()
+        ' Un cambio de fuente deja la lectura parada, como un CLOSE; OPEN debe reanudarla antes de conectar.
+        Ventana.rbtnFile.Checked = True
         For Each Casilla In {Ventana.chkMsg6msm, Ventana.chkMsg6, Ventana.chkMsg8, Ventana.chkMsg21, Ventana.chkMsg6srb, Ventana.chkMsg6svm, Ventana.chkMsg12, Ventana.chkMsg6ocean}
             Casilla.Checked = False
         Next
@@ -69,28 +71,43 @@ Public Class TramasTests
         Lineas.AddRange(Sentencias(Msg19, 2, "3"))
         Lineas.Add(Lineas(0).Substring(0, Lineas(0).Length - 2) & "00")
         Lineas.Add("\c:1765800000*" & Suma("c:1765800000") & "\" & Sentencias(Msg21)(0))
+        Lineas.Add(Sentencias(Cabecera6(992351001, 235, 10) & New String("0"c, 48))(0))
 
         Dim Puerto As Integer
-        Dim Tarea = Servidor(Ventana, Lineas.ToArray(), 5, Puerto)
+        Dim Tarea = Servidor(Ventana, Lineas.ToArray(), 6, Puerto)
+        ' OPEN no sigue hasta que el hilo lector ha extraído lo primero que llega.
+        Dim Campo = Function(Nombre As String) GetType(Form1).GetField(Nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Ventana)
+        Dim Retener As EventHandler =
+            Sub()
+                Dim Limite As Date = Now.AddSeconds(5)
+                While Ventana.btnTCPConectar.Text = "CLOSE" AndAlso (CType(Campo("mvarVectorDatosRecibidosParcial"), List(Of String)).Count = 0 OrElse CBool(Campo("mvarProcesandoTramoAnterior"))) AndAlso Now < Limite
+                    Threading.Thread.Sleep(20)
+                End While
+            End Sub
+        AddHandler Ventana.btnTCPConectar.TextChanged, Retener
         Conectar(Ventana, Puerto)
+        RemoveHandler Ventana.btnTCPConectar.TextChanged, Retener
         Tarea.Wait(5000)
         Ventana.chkFiltrarMMSI.Checked = False
 
         Dim Celda = Function(Fila As Integer, Columna As Integer) Ventana.dgvResumen.Rows(Fila).Cells(Columna).Value & ""
-        Assert.Equal(5, Ventana.dgvResumen.Rows.Count)
-        Assert.Equal({"18", "18", "19", "", "21"}, Enumerable.Range(0, 5).Select(Function(f) Celda(f, Form1.COL_TIPO)).ToArray())
-        Assert.Equal({"", "", "", "Checksum error", ""}, Enumerable.Range(0, 5).Select(Function(f) Celda(f, Form1.COL_ERROR)).ToArray())
+        Assert.Equal(6, Ventana.dgvResumen.Rows.Count)
+        Assert.Equal({"18", "18", "19", "", "21", "6"}, Enumerable.Range(0, 6).Select(Function(f) Celda(f, Form1.COL_TIPO)).ToArray())
+        Assert.Equal({"", "", "", "Checksum error", "", ""}, Enumerable.Range(0, 6).Select(Function(f) Celda(f, Form1.COL_ERROR)).ToArray())
         Assert.Equal("224000002", Celda(1, Form1.COL_MMSI))
         Assert.Equal("TEST SHIP", Celda(2, Form1.COL_NAME))
         Assert.Equal("2", Celda(2, Form1.COL_PARTES))
         Assert.Equal("BUOY ONE", Celda(4, Form1.COL_NAME))
         Assert.Equal("2025-12-15 12:00:00", Celda(4, Form1.COL_FECHAUTC))
+        ' GLA (DAC 235 FI 10) no lleva SID.
+        Assert.Equal("235", Celda(5, Form1.COL_DAC))
+        Assert.Equal("", Celda(5, Form1.COL_SID))
         Assert.Equal({"1", "3"}, Ventana.dgvFiltro.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(Form1.COL_IND).Value)).ToArray())
         Assert.Contains(Lineas(5), Ventana.txtEntrada.Text)
         Assert.Equal("Warning: Connection terminated by the server.", Ventana.lblWarning.Text)
-        Assert.Equal("Total: 5", Ventana.lblTramasTotal.Text)
-        Ayudante.Esperar(Function() Ventana.lblTramasMinuto.Text.StartsWith("5 "), 3000)
-        Assert.StartsWith("5 frames/min", Ventana.lblTramasMinuto.Text)
+        Assert.Equal("Total: 6", Ventana.lblTramasTotal.Text)
+        Ayudante.Esperar(Function() Ventana.lblTramasMinuto.Text.StartsWith("6 "), 3000)
+        Assert.StartsWith("6 frames/min", Ventana.lblTramasMinuto.Text)
         ' Un clic en el aviso lo oculta.
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ventana.lblWarning, {EventArgs.Empty})
         Assert.False(Ventana.pnlWarning.Visible)
