@@ -4,7 +4,7 @@ Namespace BraviZa.Tests
 
 ''' <summary>
 ''' Issue 6: the update check against an HttpListener on 127.0.0.1, in automatic mode only (the
-''' manual mode opens message boxes).
+''' manual mode opens message boxes), and the download of the file it names.
 ''' </summary>
 Public Class ActualizacionesTests
     Implements IDisposable
@@ -36,6 +36,7 @@ Public Class ActualizacionesTests
                 Dim c As HttpListenerContext = Servidor.GetContext()
                 Dim Texto As String = Nothing
                 If c.Request.Url.AbsolutePath = "/dais.log" Then Texto = Log
+                If c.Request.Url.AbsolutePath = "/dais_2.4.0.txt" Then Texto = "Version 2.4.0"
                 Dim Datos As Byte() = Text.Encoding.UTF8.GetBytes(If(Texto, "not found"))
                 c.Response.StatusCode = If(Texto Is Nothing, 404, 200)
                 c.Response.ContentLength64 = Datos.Length
@@ -51,6 +52,10 @@ Public Class ActualizacionesTests
         Assert.Equal("dais_2.4.0.txt", BuscarActualizaciones(Url & "dais.log", CTE_VERSION, True))
         Assert.Equal("VERSION_ACTUALIZADA_OK", BuscarActualizaciones(Url & "dais.log", "2.4.0", True))
         Assert.Equal("ERROR_CHANGELOG", BuscarActualizaciones("http://127.0.0.1:" & PuertoLibre() & "/dais.log", CTE_VERSION, True))
+        ' DOWNLOAD: the file is saved as served (under Mono through stubs/MyComputerNetwork.vb).
+        Dim Destino As String = IO.Path.GetTempFileName()
+        Assert.True(DescargarFicheroWeb(Url & "dais_2.4.0.txt", Destino, True))
+        Assert.Equal("Version 2.4.0", IO.File.ReadAllText(Destino))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
