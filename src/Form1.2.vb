@@ -400,7 +400,9 @@ Partial Class Form1
         Try
             mvarIPURL = txtIP.Text
             mvarIPURL = mvarIPURL.Replace(" ", "")
-            If ValidaIP(mvarIPURL) Then
+            ' The address is checked only to open: CLOSE, and a hang-up that presses it, must
+            ' still close whatever the box now holds.
+            If ValidaIP(mvarIPURL) OrElse btnTCPConectar.Text <> "OPEN" Then
                 lblWarning.Text = ""
             Else
                 lblWarning.Text = "Wrong IP address."
@@ -520,12 +522,15 @@ Partial Class Form1
                     My.Application.DoEvents()
 
                     ' Items are handled one per pass in arrival order, and nothing is handled
-                    ' while CTE_PAUSA is set. An item is removed only after
-                    ' Procesar_Trama_Delegado returns, so a line that throws is dropped together
-                    ' with the rest of the queue by the catch below.
+                    ' while CTE_PAUSA is set. A line that throws is dropped alone, its error is
+                    ' shown, and the loop goes on with the rest of the queue.
                     If mvarVectorDatosRecibidosParcial.Count > 0 And CTE_PAUSA = False Then
                         ' Llamada sincrona. Ejecuta en el mismo hilo
-                        Procesar_Trama_Delegado(mvarVectorDatosRecibidosParcial.Item(0))
+                        Try
+                            Procesar_Trama_Delegado(mvarVectorDatosRecibidosParcial.Item(0))
+                        Catch ex As Exception
+                            lblWarning.Text = "Warning: " & ex.Message
+                        End Try
                         mvarVectorDatosRecibidosParcial.RemoveAt(0)
                     End If
                 End While
@@ -595,9 +600,9 @@ Partial Class Form1
         Try
             ' This busy-waits while pumping messages instead of blocking the thread, so the UI
             ' keeps repainting. For example, 250 waits until the clock is 250 ms past the start.
-            Dim ts As New TimeSpan(Now.Day, Now.Hour, Now.Minute, Now.Second, Now.Millisecond)
-            Dim tfuture As TimeSpan = ts.Add(New TimeSpan(0, 0, 0, 0, MiliSegundosIn)) '- set time for future
-            Do While New TimeSpan(Now.Day, Now.Hour, Now.Minute, Now.Second, Now.Millisecond) < tfuture
+            Dim ts As Date = Now
+            Dim tfuture As Date = ts.AddMilliseconds(MiliSegundosIn) '- set time for future
+            Do While Now < tfuture
                 Try
                     System.Windows.Forms.Application.DoEvents()
                 Catch ex As Exception

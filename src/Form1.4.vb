@@ -21,6 +21,11 @@ Partial Public Class Form1
                         Return False
                     End If
                 Next
+                ' An MMSI has nine digits at most, and an empty box is no MMSI.
+                If mmsiTexto = "" OrElse mmsiTexto.Length > 9 Then
+                    txtAddMMSI_1.ForeColor = Color.Red
+                    Return False
+                End If
                 mmsiTexto = mmsiTexto.PadLeft(9, "0"c)
                 Return True
             Else
@@ -128,7 +133,8 @@ Partial Public Class Form1
             Dim resultado As String = String.Join(separador, Enumerable.Range(numeroInicial, numeroFinal - numeroInicial + 1).Select(Function(n) n.ToString().PadLeft(9, "0"c)))
             Return resultado
         Catch ex As Exception
-
+            ' Reversed bounds and any other failure reach the caller.
+            Throw
         End Try
     End Function
 

@@ -81,7 +81,7 @@ Public Module ModConstantes
                                          "56", "24", "24",
                                          "24", "48", "64", "120"}
 
-    ' MSG 6 DAC 1 FI 51 SVM (504 bits: 88-bit header, 15-bit paired-message id, MSM 48, MSG 18 part 103, MSG 19 part 162, MSG 24 part 88)
+    ' MSG 6 DAC 1 FI 51 SVM (504 bits: 88-bit header, 15-bit paired-message id, MSM 48, MSG 18 part 103, MSG 19 part 166, MSG 24 part 84)
     Public Const CTE_NUM_BITS_EMPAREJADO_SVM As Integer = 15
     Public TXT_MSG_06_MSM_FILIPINAS() As String = {"Message ID", "Repeat indicator", "Source ID (MMSI)", "Sequence number",
                                                    "Destination ID (MMSI)", "Retransmit flag", "Spare",

@@ -133,12 +133,12 @@ Partial Module ModTramaAIS
             vField(18) = vDecodificacion_radar(5)
             ' Two-digit degrees followed by minutes, so "4512.34" becomes "45º 12.34". CInt drops
             ' leading zeros, and a non-numeric prefix throws to the outer handler, which fails the
-            ' whole message.
-            vText(18) = IIf(vField(18).Length > 3, CInt(vField(18).Substring(0, 2)) & "º " & vField(18).Substring(2), "")
+            ' whole message. A missing field or one of 3 characters or fewer gives empty text.
+            vText(18) = If(Len(vField(18)) > 3, CInt(vField(18).Substring(0, 2)) & "º " & vField(18).Substring(2), "")
             vField(19) = vDecodificacion_radar(6)
-            ' Three-digit degrees, so "00312.5" becomes "3º 12.5". Values of 4 characters or fewer
-            ' give empty text.
-            vText(19) = IIf(vField(19).Length > 4, CInt(vField(19).Substring(0, 3)) & "º " & vField(19).Substring(3), "")
+            ' Three-digit degrees, so "00312.5" becomes "3º 12.5". A missing field or one of 4
+            ' characters or fewer gives empty text.
+            vText(19) = If(Len(vField(19)) > 4, CInt(vField(19).Substring(0, 3)) & "º " & vField(19).Substring(3), "")
 
             For i = 0 To vCommit.Length - 1
                 vCommit(i) = True

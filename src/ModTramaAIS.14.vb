@@ -13,12 +13,13 @@ Partial Module ModTramaAIS
         Dim I As Integer = 0
         Try
             '                    504bits
-            If strBit.Length < 504 Then
+            If strBit.Length < 504 And AbrirVentana Then
                 MsgBox("Msg length = " & strBit.Length & " < 504")
             End If
 
-            ' Only a warning is shown for short input; padding with "0" lets decoding go on, so
-            ' missing trailing fields read as zero instead of Substring failing past the end.
+            ' Only a warning is shown for short input, and only with the window; padding with "0"
+            ' lets decoding go on, so missing trailing fields read as zero instead of Substring
+            ' failing past the end.
             strBit = strBit.PadRight(504, "0")
 
             Dim NombreBarco As String = "MESSAGE 6 - SVM"
@@ -357,13 +358,13 @@ Partial Module ModTramaAIS
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 6-MSM ", "--------------", "", 11)
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 18 ", "--------------", "", 17)
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 19 ", "--------------", "", 34)
-                Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 24 ", "--------------", "", 42)
+                Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 24 ", "--------------", "", 43)
             Else
                 Insertar_Fila(vTextos, Valores, vComentario, "ID msg", IdMsgEmparejado, "", 9)
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 6-MSM ", "--------------", "", 10)
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 18 ", "--------------", "", 16)
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 19 ", "--------------", "", 33)
-                Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 24 ", "--------------", "", 41)
+                Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 24 ", "--------------", "", 42)
             End If
 
             ' Gets the padded length, so it is never below 504.

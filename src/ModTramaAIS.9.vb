@@ -412,11 +412,13 @@ Partial Module ModTramaAIS
             cBit = New Char() {}
             cBit = StrReverse(vValor(31)).ToCharArray()
 
-            ' Bits 0 to 8 are labelled SD1 to SD9 by position. Bit 9 is handled separately, so
-            ' vPos(31) must be at least 10.
-            For nPos As Integer = 0 To 8
+            ' Bits 0 to 6 are labelled SD1 to SD7 by position; bits 7 to 9 are handled separately,
+            ' so vPos(31) must be at least 10.
+            For nPos As Integer = 0 To 6
                 vDetalle(31) = vDetalle(31) & IIf(cBit(nPos) = "1", "SD" & (nPos + 1) & " Dig output-" & (nPos + 1) & ", ", "")
             Next
+            vDetalle(31) = vDetalle(31) & IIf(cBit(7) = "1", "Form A, ", "")
+            vDetalle(31) = vDetalle(31) & IIf(cBit(8) = "1", "Form B, ", "")
 
             vDetalle(31) = vDetalle(31) & IIf(cBit(9) = "1", "SP Power output SP Mosfet , ", "")
 

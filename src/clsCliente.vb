@@ -101,7 +101,8 @@ Public Class clsCliente
 
 
     Private Function ConectarConTimeout(ip As String, puerto As Integer, timeoutMs As Integer, ByRef cliente As TcpClient, ByRef mensaje As String) As Boolean
-        cliente = New TcpClient()
+        ' The client that Conectar prepared, with its send timeout, is the one that connects.
+        If cliente Is Nothing Then cliente = New TcpClient()
 
         Try
             Dim resultadoAsync = cliente.BeginConnect(ip, puerto, Nothing, Nothing)

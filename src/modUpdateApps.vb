@@ -42,7 +42,9 @@ Module modUpdateApps
                 webresponse = myreq.GetResponse
             Catch ex As Exception
                 If EsRevisionAutomaticaIn = False Then
-                    If (Err.Number = 5) Then
+                    ' Only a server that answers with an error status has no updates; a server
+                    ' that cannot be reached or does not answer in time is a connection error.
+                    If TypeOf ex Is System.Net.WebException AndAlso CType(ex, System.Net.WebException).Status = System.Net.WebExceptionStatus.ProtocolError Then
                         MsgBox("There are no updates available.", MsgBoxStyle.Information)
                     Else
                         MsgBox("Unable to connect to the update server. Please check your Internet connection or the connection path and try again.", MsgBoxStyle.Information)
@@ -60,11 +62,13 @@ Module modUpdateApps
 
                 Dim webdata As StreamReader = New StreamReader(receiveStream, System.Text.Encoding.UTF8, False)
                 Dim cadena As String
-                cadena = webdata.ReadToEnd()
-                Console.WriteLine(cadena)
-
-                webdata.Close()
-                webresponse.Close()
+                Try
+                    cadena = webdata.ReadToEnd()
+                    Console.WriteLine(cadena)
+                Finally
+                    webdata.Close()
+                    webresponse.Close()
+                End Try
 
                 Dim lineas As String() = Split(cadena, "* Version:")
                 Dim partes As String()
@@ -159,6 +163,7 @@ Module modUpdateApps
                 Return fichero
 
             Else
+                webresponse.Close()
                 If EsRevisionAutomaticaIn = False Then
                     MsgBox("The request could not be processed on the server", MsgBoxStyle.Information)
                 End If

@@ -3,8 +3,8 @@ Imports System.Net
 Namespace BraviZa.Tests
 
 ''' <summary>
-''' Issue 6: the update check against an HttpListener on 127.0.0.1, in automatic mode only (the
-''' manual mode opens message boxes), and the download of the file it names.
+''' Issue 6: the update check against an HttpListener on 127.0.0.1, and the download of the file
+''' it names; the manual check's message boxes are read and closed by Ayudante.Mensajes.
 ''' </summary>
 Public Class ActualizacionesTests
     Implements IDisposable
@@ -56,6 +56,14 @@ Public Class ActualizacionesTests
         Dim Destino As String = IO.Path.GetTempFileName()
         Assert.True(DescargarFicheroWeb(Url & "dais_2.4.0.txt", Destino, True))
         Assert.Equal("Version 2.4.0", IO.File.ReadAllText(Destino))
+    End Sub
+
+    <Fact>
+    Public Sub RevisionManual_SinConexion_O_SinActualizaciones()
+        ' A server that cannot be reached is a connection error; one that answers 404 has no updates.
+        Assert.Equal({"Unable to connect to the update server. Please check your Internet connection or the connection path and try again."},
+                     Ayudante.Mensajes(Sub() BuscarActualizaciones("http://127.0.0.1:" & PuertoLibre() & "/dais.log", CTE_VERSION, False)))
+        Assert.Equal({"There are no updates available."}, Ayudante.Mensajes(Sub() BuscarActualizaciones(Url & "otro.log", CTE_VERSION, False)))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -46,6 +46,26 @@ Public Module Ayudante
     End Sub
 
     ''' <summary>
+    ''' Los textos de los mensajes (MsgBox) que abre la acción, cerrados al aparecer. Lee el campo
+    ''' msgbox_text del formulario de mensajes de Mono.
+    ''' </summary>
+    Public Function Mensajes(Accion As Action) As String()
+        Dim Textos As New List(Of String)
+        Using Reloj As New Timer With {.Interval = 100}
+            AddHandler Reloj.Tick,
+                Sub()
+                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(v) v.GetType().Name = "MessageBoxForm").ToList()
+                        Textos.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                        f.Close()
+                    Next
+                End Sub
+            Reloj.Start()
+            Accion()
+        End Using
+        Return Textos.ToArray()
+    End Function
+
+    ''' <summary>
     ''' Texto AIS de seis bits, rellenado con "@" hasta Caracteres.
     ''' </summary>
     Public Function Texto6(Texto As String, Caracteres As Integer) As String
