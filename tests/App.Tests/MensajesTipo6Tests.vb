@@ -92,6 +92,13 @@ Namespace BraviZa.Tests
             Assert.Contains("45º 12.34", texto)
             Assert.Contains("3º 12.5", texto)
 
+            ' Without latitude and longitude fields the rest still decodes, with empty position text.
+            Dim corta As String = Cabecera6(224990003, 990, 22) &
+                                  Bits(1, 8) & Bits(1, 8) & Bits(224990004, 30) & Bits(20, 10) & OchoBits("$RSTAT,1F,4A,0C,12.5")
+            texto = Decodificar(corta, 990, 22, -1)
+            Assert.Contains("Radar MMSI  224990004", texto)
+            Assert.Contains("Supply voltage  12.5 V", texto)
+
             ' DAC 11 FI 11 borrows the first nine widths of the SRB table: nPart 0x31, then "HI".
             Dim bits11 As String = Cabecera6(224011001, 11, 11) & Bits(&H31, 8) & OchoBits("HI")
             texto = Decodificar(bits11, 11, 11, -1)
