@@ -569,8 +569,13 @@ Partial Class Form1
         Try
             ' This reuses the close branch of the button handler. It acts only while the button
             ' still reads "CLOSE", so it has no effect once the connection is already shown as
-            ' closed.
+            ' closed. The lines the server sent before it hung up are processed first, since the
+            ' close ends the processing loop and empties the queue.
             If btnTCPConectar.Text = "CLOSE" Then
+                Do While mvarVectorDatosRecibidosParcial.Count > 0
+                    Procesar_Trama_Delegado(mvarVectorDatosRecibidosParcial.Item(0))
+                    mvarVectorDatosRecibidosParcial.RemoveAt(0)
+                Loop
                 btnTCPConectar_click(Nothing, Nothing)
                 lblWarning.Text = "Warning: Connection terminated by the server."
                 Me.Refresh()

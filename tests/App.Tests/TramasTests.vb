@@ -114,6 +114,25 @@ Public Class TramasTests
     End Sub
 
     <Fact>
+    Public Sub LoRecibidoAntesDelCuelgueSeProcesa()
+        Dim Ventana As Form1 = Ayudante.Formulario()
+        Ventana.btnBorrar.PerformClick()
+        Dim Lineas() As String = Enumerable.Range(1, 5).Select(Function(i) Sentencias(Cabecera(224000010 + i, 18) & New String("0"c, 130))(0)).ToArray()
+        Dim Puerto As Integer
+        Dim Tarea = Servidor(Ventana, Lineas, 0, Puerto)
+        ' El servidor manda las líneas y cuelga antes de que el bucle de procesado arranque.
+        Dim Retener As EventHandler =
+            Sub()
+                If Ventana.btnTCPConectar.Text = "CLOSE" Then Tarea.Wait(5000) : Threading.Thread.Sleep(500)
+            End Sub
+        AddHandler Ventana.btnTCPConectar.TextChanged, Retener
+        Conectar(Ventana, Puerto)
+        RemoveHandler Ventana.btnTCPConectar.TextChanged, Retener
+        Assert.Equal("Warning: Connection terminated by the server.", Ventana.lblWarning.Text)
+        Assert.Equal(5, Ventana.dgvResumen.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub LaPausaRetieneLaColaHastaReanudar()
         Dim Ventana As Form1 = Ayudante.Formulario()
         Ventana.btnBorrar.PerformClick()
