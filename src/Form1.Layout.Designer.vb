@@ -3,7 +3,7 @@ Partial Class Form1
 
     'NOTA: el Diseñador de Windows Forms requiere el siguiente procedimiento.
     'It creates every control and component that Form1.vb, Form1.Designer.vb and
-    'Form1.2.Designer.vb declare, and gives each one a Name equal to its field name, because the
+    'Form1.Filtros.Designer.vb declare, and gives each one a Name equal to its field name, because the
     'code looks controls up by name (TabPage1..TabPage3, the grid columns).
     '
     'Layout of the 1280x720 window:

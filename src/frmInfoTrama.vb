@@ -2,7 +2,7 @@ Namespace BraviZa
 ''' <summary>
 ''' Details window of one frame. Abrir_Ventana_Detalles (ModTramaAIS.vb) sets the fields below and
 ''' then either calls Show on a new window, which fills itself in Load, or calls
-''' Actualizar_Informacion_Formulario on the window it reuses. Detectar_Ventana_Abierta (Form1.2.vb)
+''' Actualizar_Informacion_Formulario on the window it reuses. Detectar_Ventana_Abierta (Form1.FicheroTCP.vb)
 ''' and Devolver_Ventana_Abierta find these windows by the Name "frmInfoTrama".
 ''' </summary>
 Public Class frmInfoTrama
