@@ -21,7 +21,7 @@ Partial Class Form1
     Dim mvarchkMsg6ocean As Boolean = False
 
     Dim mvarRutaFileExport As String = ""
-    Dim SAVE_FILE_LOG As Boolean = False
+    Dim mvarGuardarLog As Boolean = False
     Dim mvarRutaFileLog As String = ""
 
     Dim mvarDatosRecibidosPuertoTCP As String = ""
@@ -117,7 +117,7 @@ Partial Class Form1
                     mvarBotonTab.Location = New Point(pt.X, pt.Y - mvarBotonTab.Height)
                     mvarBotonTab.BackColor = Color.FromArgb(255, 230, 236, 240)
                 Else
-                    mvarBotonTab.Location = New Point(pt.X + (mvarBotonTab.Width - COL_SID) * (i - 1), pt.Y - mvarBotonTab.Height)
+                    mvarBotonTab.Location = New Point(pt.X + (mvarBotonTab.Width - 10) * (i - 1), pt.Y - mvarBotonTab.Height)
                 End If
             Next
         Catch ex As Exception
@@ -235,7 +235,7 @@ Partial Class Form1
     End Sub
 
 
-    Private Sub dgvResumen_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvResumen.CellDoubleClick
+    Private Sub dgvResumen_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvResumen.CellDoubleClick
         Try
             ' The row is taken from the current selection, not from e.RowIndex. If no row is
             ' selected, SelectedRows(0) throws and the error is shown in the message box.
@@ -252,7 +252,7 @@ Partial Class Form1
         End Try
     End Sub
 
-    Private Sub dgvFiltro_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvFiltro.CellDoubleClick
+    Private Sub dgvFiltro_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvFiltro.CellDoubleClick
         Try
             Dim fila_actual As Integer = Me.dgvFiltro.SelectedRows(0).Index
 
@@ -281,7 +281,7 @@ Partial Class Form1
     ''' There is at most one detail window per frame index. An open frmInfoTrama with the same
     ''' mvarIdVentana is brought to the front instead of a second one being opened.
     ''' </summary>
-    Private Function Detectar_Ventana_Abierta(IdFila As Integer)
+    Private Function Detectar_Ventana_Abierta(IdFila As Integer) As Boolean
         Try
             For Each x As Object In My.Application.OpenForms
                 If x.name = "frmInfoTrama" Then
@@ -331,7 +331,7 @@ Partial Class Form1
                     Dim miString As String = ""
                     Dim TramaNMEA As String = ""
                     Dim MiCabeceraTelsaRex As String = ""
-                    Dim ind_tramaNMEA As String = 0
+                    Dim ind_tramaNMEA As Long = 0
 
                     ' A byte order mark in the file overrides the ASCII default.
                     Dim Reader = New System.IO.StreamReader(ruta, System.Text.Encoding.ASCII, True)
@@ -372,7 +372,7 @@ Partial Class Form1
         End Try
     End Sub
 
-    Function ValidaIP(ByRef direccionIP As String) As String
+    Function ValidaIP(ByRef direccionIP As String) As Boolean
         Try
             Dim ip As New System.Net.IPAddress(New Byte() {0, 0, 0, 0})
             ' When TryParse fails it sets ip to Nothing, so ToString throws and the catch returns
@@ -522,9 +522,9 @@ Partial Class Form1
                     My.Application.DoEvents()
 
                     ' Items are handled one per pass in arrival order, and nothing is handled
-                    ' while CTE_PAUSA is set. A line that throws is dropped alone, its error is
+                    ' while mvarPausa is set. A line that throws is dropped alone, its error is
                     ' shown, and the loop goes on with the rest of the queue.
-                    If mvarVectorDatosRecibidosParcial.Count > 0 And CTE_PAUSA = False Then
+                    If mvarVectorDatosRecibidosParcial.Count > 0 And mvarPausa = False Then
                         ' Llamada sincrona. Ejecuta en el mismo hilo
                         Try
                             Procesar_Trama_Delegado(mvarVectorDatosRecibidosParcial.Item(0))

@@ -127,11 +127,9 @@ Partial Public Class Form1
             If numeroInicial > numeroFinal Then
                 Throw New ArgumentException("El primer número debe ser menor o igual que el segundo.")
             End If
-            Dim separador As String = "-"
             ' Count is numeroFinal - numeroInicial + 1, so equal bounds give one entry; for
             ' example, 5 and 7 give "000000005-000000006-000000007".
-            Dim resultado As String = String.Join(separador, Enumerable.Range(numeroInicial, numeroFinal - numeroInicial + 1).Select(Function(n) n.ToString().PadLeft(9, "0"c)))
-            Return resultado
+            Return String.Join("-", Enumerable.Range(numeroInicial, numeroFinal - numeroInicial + 1).Select(Function(n) n.ToString().PadLeft(9, "0"c)))
         Catch ex As Exception
             ' Reversed bounds and any other failure reach the caller.
             Throw
@@ -175,7 +173,7 @@ Partial Public Class Form1
             lblExamples.Text = mmsiExample
             ' The label covers the division panel at its width so the examples sit over it.
             lblExamples.Location = New Point(pnlDivision.Left, pnlDivision.Top)
-            lblExamples.Size = New Point(pnlDivision.Width, lblExamples.Height)
+            lblExamples.Size = New Size(pnlDivision.Width, lblExamples.Height)
             lblExamples.BringToFront()
             lblExamples.Visible = True
 
@@ -200,7 +198,7 @@ Partial Public Class Form1
             lblExamples.Text = mmsiExample
             ' The range examples start at the top of the form instead of at the panel.
             lblExamples.Location = New Point(pnlDivision.Left, 1)
-            lblExamples.Size = New Point(pnlDivision.Width, lblExamples.Height)
+            lblExamples.Size = New Size(pnlDivision.Width, lblExamples.Height)
             lblExamples.BringToFront()
             lblExamples.Visible = True
 
@@ -226,7 +224,7 @@ Partial Public Class Form1
                     ' one.
                     IO.File.WriteAllText(mvarRutaFileLog, String.Empty)
                     txtRutaLog.Text = mvarRutaFileLog
-                    SAVE_FILE_LOG = True
+                    mvarGuardarLog = True
                     chkAlmacenarLog.Text = "STOP"
                 Else
                     ' A cancelled dialog leaves the box unchecked, so it never shows recording
@@ -235,7 +233,7 @@ Partial Public Class Form1
                 End If
             Else
                 txtRutaLog.Text = ""
-                SAVE_FILE_LOG = False
+                mvarGuardarLog = False
                 chkAlmacenarLog.Text = "REC"
                 Try
                     If Not IsNothing(fDebug) Then
@@ -250,7 +248,7 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
-            SAVE_FILE_LOG = False
+            mvarGuardarLog = False
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -258,7 +256,7 @@ Partial Public Class Form1
     Public Function SeleccionarFichero() As String
         Try
             Dim fileDialog As New SaveFileDialog()
-            fileDialog.InitialDirectory = "c:\\"
+            fileDialog.InitialDirectory = "c:\"
             fileDialog.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
             fileDialog.RestoreDirectory = True
 
@@ -277,7 +275,7 @@ Partial Public Class Form1
     Public Sub FileRaw(texto As String)
         Try
             ' Lines that arrive while recording is off are dropped.
-            If Not Me.SAVE_FILE_LOG Then Exit Sub
+            If Not Me.mvarGuardarLog Then Exit Sub
             ' The writer opens lazily in append mode on the first line, so it keeps the emptied
             ' file from the REC step and adds to it.
             If fDebug Is Nothing Then

@@ -33,8 +33,8 @@ Partial Public Class Form1
                 SerialPort1.BaudRate = CInt(cmbConfiguracionSerial232.Text)
                 SerialPort1.PortName = cmbSerials.SelectedItem
                 'tiempos de timeout en milisegundos 
-                SerialPort1.ReadTimeout = (1000)
-                SerialPort1.WriteTimeout = (1000)
+                SerialPort1.ReadTimeout = 1000
+                SerialPort1.WriteTimeout = 1000
                 SerialPort1.DataBits = 8
                 SerialPort1.StopBits = IO.Ports.StopBits.Two
                 SerialPort1.Parity = IO.Ports.Parity.None
@@ -109,13 +109,13 @@ Partial Public Class Form1
 
     Private Sub lnkRefrescarCOM_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRefrescarCOM.LinkClicked
         Try
-            Dim ace As String = cmbSerials.Text
+            Dim PuertoAnterior As String = cmbSerials.Text
             cmbSerials.Items.Clear()
             cmbSerials.Items.AddRange(System.IO.Ports.SerialPort.GetPortNames())
             ' FindString matches by prefix, so the old text is restored whenever some listed port
             ' starts with it.
-            If cmbSerials.FindString(ace) >= 0 Then
-                cmbSerials.Text = ace
+            If cmbSerials.FindString(PuertoAnterior) >= 0 Then
+                cmbSerials.Text = PuertoAnterior
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Failed to refresh ports.")
@@ -159,7 +159,7 @@ Partial Public Class Form1
         Try
             ' A non-empty start value makes the Do Until loop run at least once.
             Dim ValorDevuelto As String = " "
-            Dim NumerosCabezeraTelsaRex As String = ""
+            Dim NumerosCabeceraTelsaRex As String = ""
             Dim Indice As Long = 0
 
             Do Until ValorDevuelto = ""
@@ -168,18 +168,18 @@ Partial Public Class Form1
                 TramasIn = TramasIn.TrimStart()
                 Indice = 0
                 'extraemos la cabecera de TELSAREX
-                NumerosCabezeraTelsaRex = ExtraerCabeceraTelsaRex(TramasIn)
+                NumerosCabeceraTelsaRex = ExtraerCabeceraTelsaRex(TramasIn)
                 'buscamos si en el array hay una trama
                 ValorDevuelto = ExtraerTrama(TramasIn, Indice)
                 'si hemos encontrado trama
                 If ValorDevuelto <> "" Then
                     ' The header tag goes after the message, past its checksum. It is empty when
                     ' no header came before the message.
-                    mvarVectorDatosRecibidosParcial.Add((ValorDevuelto) + (NumerosCabezeraTelsaRex))
+                    mvarVectorDatosRecibidosParcial.Add(ValorDevuelto & NumerosCabeceraTelsaRex)
                 End If
                 'si no ha encontrado fin de trama, devuelve 0 y no entraría mas veces el bucle
                 'si se ha acabado de procesar el buffer también acaba el bucle
-                If Indice = 0 Or TramasIn = (vbCrLf) Then Exit Do
+                If Indice = 0 Or TramasIn = vbCrLf Then Exit Do
 
                 'si se ha parado la lectura del puerto también se sale del bucle
                 If mvarStopRead = True Then
@@ -208,30 +208,30 @@ Partial Public Class Form1
     Private Function ExtraerCabeceraTelsaRex(ByRef DatosIn As String) As String
         'SI EXISTE UNA CABECERA DE TelsaRex MODIFICAMOS EL ARRAY
         Try
-            Dim PrimerIntro, PrimerAdmiracion As Integer
+            Dim AdmiracionTrasBarra, PrimerAdmiracion As Integer
 
             PrimerAdmiracion = InStr(DatosIn, "!")
-            PrimerIntro = InStr(DatosIn, "\!") + 1
+            AdmiracionTrasBarra = InStr(DatosIn, "\!") + 1
             'si existe \! pero sólo hemos encontrado un ! significaria ha entrado en medio de la cabecera (los caracteres ;()\!*NO permitidos )
-            If PrimerAdmiracion = PrimerIntro Then
+            If PrimerAdmiracion = AdmiracionTrasBarra Then
                 'vemos si existe algún otro ! para comprobar que se ha partido la cabecera
                 Dim datossplit() As String = Split(DatosIn, "\!")
                 If datossplit.Length > 1 Then
                     If datossplit(0).Length > 0 Then
                         'SACAMOS EL SIGNO DE \ BARRA IZQUIERDA
-                        Dim BarraVertical As Integer = InStrRev(datossplit(0), "\")
+                        Dim BarraInvertida As Integer = InStrRev(datossplit(0), "\")
                         ' With no leading "\" the header start was cut off. Reading then begins at
                         ' position 2, so the first character is dropped.
-                        If BarraVertical = 0 Then
-                            BarraVertical = 1
+                        If BarraInvertida = 0 Then
+                            BarraInvertida = 1
                         End If
                         ' For "\c:123*00\!AIVDM..." the part before "\!" is "\c:123*00", and the
                         ' header becomes "c:123*00".
-                        Dim NumerosCabezera As String = Mid(datossplit(0), BarraVertical + 1, datossplit(0).Length)
+                        Dim NumerosCabecera As String = Mid(datossplit(0), BarraInvertida + 1, datossplit(0).Length)
                         ' A fragment of 2 characters or fewer, or one that runs across a line
                         ' break, gives no header.
-                        If NumerosCabezera.Length > 2 And InStr(NumerosCabezera, vbCrLf) = 0 Then
-                            Return "###CABECERA_TELSAREX###\" & NumerosCabezera & "\"
+                        If NumerosCabecera.Length > 2 And InStr(NumerosCabecera, vbCrLf) = 0 Then
+                            Return CTE_CABECERA_TELSAREX & "\" & NumerosCabecera & "\"
                         End If
                     End If
                 End If
@@ -517,7 +517,7 @@ Partial Public Class Form1
             Catch ex As Exception
             End Try
 
-            ' 0 is file, 1 is COM, 2 is TCP. Checking a button raises rbtnCOM_CheckedChanged,
+            ' 0 is file, 1 is COM, 2 is TCP. Checking a button raises rbtnFuente_CheckedChanged,
             ' which closes open connections.
             Select Case My.Settings.OpcionConexion
                 Case 0
@@ -537,7 +537,7 @@ Partial Public Class Form1
     ''' Runs for both the button that turns off and the one that turns on, so a switch runs it
     ''' twice.
     ''' </summary>
-    Private Sub rbtnCOM_CheckedChanged(sender As Object, e As EventArgs) Handles rbtnCOM.CheckedChanged, rbtnFile.CheckedChanged, rbtnTCP.CheckedChanged
+    Private Sub rbtnFuente_CheckedChanged(sender As Object, e As EventArgs) Handles rbtnCOM.CheckedChanged, rbtnFile.CheckedChanged, rbtnTCP.CheckedChanged
         Try
 
             'reset a tramas minutos

@@ -205,7 +205,7 @@ Partial Public Class Form1
     ''' datos.
     ''' </summary>
     Public Sub Activar_BotonPlayPausa()
-        CTE_PAUSA = False
+        mvarPausa = False
         btnPlayPause.Text = "PAUSE"
         btnPlayPause.Enabled = HayDatosEntrando()
     End Sub
@@ -214,14 +214,14 @@ Partial Public Class Form1
     ''' Procesado en pausa y botón desactivado (durante la exportación).
     ''' </summary>
     Public Sub Apagar_BotonPlayPausa()
-        CTE_PAUSA = True
+        mvarPausa = True
         btnPlayPause.Enabled = False
     End Sub
 
     Private Sub btnPlayPause_Click(sender As Object, e As EventArgs) Handles btnPlayPause.Click
         Try
-            CTE_PAUSA = Not CTE_PAUSA
-            btnPlayPause.Text = If(CTE_PAUSA, "PLAY", "PAUSE")
+            mvarPausa = Not mvarPausa
+            btnPlayPause.Text = If(mvarPausa, "PLAY", "PAUSE")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -247,7 +247,7 @@ Partial Public Class Form1
 
             Dim Total As Long = mvarHistorialTramas.Sum(Function(d) d.NumTramas)
             lblTramasMinuto.Text = Total & " frames/min" & If(mvarMinutoCompleto, "", " (<1 min)")
-            If Not CTE_PAUSA Then btnPlayPause.Enabled = HayDatosEntrando()
+            If Not mvarPausa Then btnPlayPause.Enabled = HayDatosEntrando()
         Catch ex As Exception
         End Try
     End Sub

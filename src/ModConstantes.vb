@@ -14,7 +14,7 @@ Public Module ModConstantes
     ''' <summary>
     ''' Pausa del procesado: mientras vale True, el bucle de Form1 no saca tramas de la cola.
     ''' </summary>
-    Public CTE_PAUSA As Boolean = False
+    Public mvarPausa As Boolean = False
 
     ''' <summary>
     ''' Color de un botón de fuente abierto (CLOSE) y cerrado (OPEN).

@@ -158,12 +158,12 @@ Public Class TramasTests
         Dim Registro As String = IO.Path.GetTempFileName()
         Dim Campo = Function(Nombre As String) GetType(Form1).GetField(Nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Campo("mvarRutaFileLog").SetValue(Ventana, Registro)
-        Campo("SAVE_FILE_LOG").SetValue(Ventana, True)
+        Campo("mvarGuardarLog").SetValue(Ventana, True)
         Dim Puerto As Integer
         Dim Tarea = Servidor(Ventana, Lineas, 2, Puerto, Pausar, Reanudar)
         Conectar(Ventana, Puerto)
         Tarea.Wait(5000)
-        Campo("SAVE_FILE_LOG").SetValue(Ventana, False)
+        Campo("mvarGuardarLog").SetValue(Ventana, False)
         Ventana.fDebug.Close()
         Ventana.fDebug = Nothing
         Assert.Equal(0, FilasEnPausa)
