@@ -17,7 +17,6 @@ Partial Module ModTramaAIS
             Dim vDesc(vPos.Length - 1) As String
             Dim vOK(vPos.Length - 1) As Boolean
             Dim cont As Integer = 0
-            Dim strAux As String
 
 
             ' Fields are read in order, and cont is the running bit offset, so reordering any read
@@ -116,8 +115,7 @@ Partial Module ModTramaAIS
                 vOK(i) = True
             Next
 
-            strAux = vTrama(2)
-            Incluir_Nombre(vTextos, vTrama, vDesc, strAux, 3, Nothing)
+            Incluir_Nombre(vTextos, vTrama, vDesc, vTrama(2), 3, Nothing)
 
             Procesar_Trama_NMEA(strNMEA, vTextos, vTrama, vDesc, strBit.Length)
             Abrir_Ventana_Detalles(nFila, vTextos, vTrama, vDesc, vOK, AbrirVentana, strTipoMSG, False)

@@ -21,7 +21,7 @@ Partial Module ModTramaAIS
             ' Fewer raises an index error, which the Catch block reports.
             Dim vCampo(vPos.Length - 1) As String
             Dim vTexto(vPos.Length - 1) As String
-            Dim vBit(vPos.Length - 1) As Boolean
+            Dim vResaltado(vPos.Length - 1) As Boolean
             Dim iCont As Integer = 0
 
             'Message Header:
@@ -66,12 +66,12 @@ Partial Module ModTramaAIS
             iCont += vPos(9)
 
             Dim dblValor As Double = 0
-            vTexto(10) = BitToPoscion(strBit, iCont, vPos(10), False, dblValor, 4)       'Longitude, (En cada pasada, le añado 4 ceros a la derecha necesarios para el algoritmo)
+            vTexto(10) = BitToPosicion(strBit, iCont, vPos(10), False, dblValor, 4)       'Longitude, (En cada pasada, le añado 4 ceros a la derecha necesarios para el algoritmo)
             iCont += vPos(10)
             vCampo(10) = dblValor
 
             dblValor = 0
-            vTexto(11) = BitToPoscion(strBit, iCont, vPos(11), True, dblValor, 4)        'Latitude, (En cada pasada, le añado 4 ceros a la derecha necesarios para el algoritmo)
+            vTexto(11) = BitToPosicion(strBit, iCont, vPos(11), True, dblValor, 4)        'Latitude, (En cada pasada, le añado 4 ceros a la derecha necesarios para el algoritmo)
             iCont += vPos(11)
             vCampo(11) = dblValor
 
@@ -155,18 +155,18 @@ Partial Module ModTramaAIS
 
             ' Substring throws if strBit is shorter than the field, and the error is returned as
             ' text.
-            Dim vTexto1() As Char = strBit.Substring(iCont, vPos(21)).ToCharArray                                       'Digital Input
-            For i As Integer = 0 To vTexto1.Length - 1
+            Dim vEntradas1() As Char = strBit.Substring(iCont, vPos(21)).ToCharArray                                    'Digital Input
+            For i As Integer = 0 To vEntradas1.Length - 1
                 ' Inputs are listed from the highest index down, each followed by a comma. For
                 ' example, "1010" gives In3=1,In2=0,In1=1,In0=0,
-                vCampo(21) += "In" & (vTexto1.Length - i - 1) & "=" & vTexto1(i) & ","
+                vCampo(21) += "In" & (vEntradas1.Length - i - 1) & "=" & vEntradas1(i) & ","
             Next
             vTexto(21) = "Digital Input: 0=Off, 1=On"
             iCont += vPos(21)
 
-            Dim vTexto2() As Char = strBit.Substring(iCont, vPos(22)).ToCharArray
-            For i As Integer = 0 To vTexto2.Length - 1
-                vCampo(22) += "In" & (vTexto2.Length - i - 1) & "=" & vTexto2(i) & ","
+            Dim vEntradas2() As Char = strBit.Substring(iCont, vPos(22)).ToCharArray
+            For i As Integer = 0 To vEntradas2.Length - 1
+                vCampo(22) += "In" & (vEntradas2.Length - i - 1) & "=" & vEntradas2(i) & ","
             Next
             vTexto(22) = "Digital Input: 0=Off, 1=On"
             iCont += vPos(22)
@@ -178,13 +178,12 @@ Partial Module ModTramaAIS
             vCampo(24) = BitToInt(strBit, iCont, vPos(24))                                                        'Spare
             iCont += vPos(24)
 
-            For i As Integer = 0 To vBit.Length - 1 : vBit(i) = True : Next
+            For i As Integer = 0 To vResaltado.Length - 1 : vResaltado(i) = True : Next
 
-            Dim strIMO As String = vCampo(2) 'MMSI
-            Incluir_Nombre(vTextos, vCampo, vTexto, strIMO, 3, Nothing)
+            Incluir_Nombre(vTextos, vCampo, vTexto, vCampo(2), 3, Nothing) 'MMSI
 
             Procesar_Trama_NMEA(strNMEA, vTextos, vCampo, vTexto, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, vCampo, vTexto, vBit, AbrirVentana, strTexto, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, vCampo, vTexto, vResaltado, AbrirVentana, strTexto, False)
 
             Return ""
         Catch ex As Exception

@@ -55,13 +55,13 @@ Partial Module ModTramaAIS
 
             'Longitud
             Dim dLongitud As Double = 0
-            vDetalles(10) = BitToPoscion(strBit, pos, vPos(10), False, dLongitud, 4)
+            vDetalles(10) = BitToPosicion(strBit, pos, vPos(10), False, dLongitud, 4)
             pos += vPos(10)
             vCampos(10) = dLongitud
 
             'Latitud
             Dim dLatitud As Double = 0
-            vDetalles(11) = BitToPoscion(strBit, pos, vPos(11), True, dLatitud, 4)
+            vDetalles(11) = BitToPosicion(strBit, pos, vPos(11), True, dLatitud, 4)
             pos += vPos(11)
             vCampos(11) = dLatitud
 
@@ -112,7 +112,6 @@ Partial Module ModTramaAIS
 
             vCampos(19) = BitToInt(strBit, pos, vPos(19)) 'Number of light flashes since last autonomous interrogation
             pos += vPos(19)
-            vCampos(19) = vCampos(19)
             vCampos(19) = FormatNumber(vCampos(19), 0)
             vDetalles(19) = "nº flash"
 

@@ -20,9 +20,9 @@ Partial Module ModTramaAIS
 
             Dim strTipoMensaje As String = "MESSAGE 6 TELSAREX"
 
-            ' Array assignment copies the reference, so writes through vTextosOut land in the
+            ' Array assignment copies the reference, so writes through vTextos land in the
             ' caller's vTextosIn.
-            Dim vTextosOut() As String = vTextosIn
+            Dim vTextos() As String = vTextosIn
             ' Sized from vPos, which must have at least 34 entries (indices 0 to 33) or the
             ' indexing below throws into the Catch.
             Dim vTrad(vPos.Length - 1) As String
@@ -73,17 +73,17 @@ Partial Module ModTramaAIS
             Pos += CInt(vPos(9))
             vInfo(9) = "SID=3 => MF36 Circuit"
 
-            Dim VDouble As Double = 0
-            ' The numeric coordinate comes back through VDouble, and the returned text becomes the
+            Dim dLongitud As Double = 0
+            ' The numeric coordinate comes back through dLongitud, and the returned text becomes the
             ' note.
-            vInfo(10) = BitToPoscion(strBit, Pos, CInt(vPos(10)), False, VDouble, 4)
+            vInfo(10) = BitToPosicion(strBit, Pos, CInt(vPos(10)), False, dLongitud, 4)
             Pos += CInt(vPos(10))
-            vTrad(10) = VDouble
+            vTrad(10) = dLongitud
 
-            Dim VDouble2 As Double = 0
-            vInfo(11) = BitToPoscion(strBit, Pos, CInt(vPos(11)), True, VDouble2, 4)
+            Dim dLatitud As Double = 0
+            vInfo(11) = BitToPosicion(strBit, Pos, CInt(vPos(11)), True, dLatitud, 4)
             Pos += CInt(vPos(11))
-            vTrad(11) = VDouble2
+            vTrad(11) = dLatitud
 
 
             vTrad(12) = BitToInt(strBit, Pos, CInt(vPos(12)))
@@ -138,53 +138,52 @@ Partial Module ModTramaAIS
 
             vTrad(19) = BitToInt(strBit, Pos, CInt(vPos(19)))
             Pos += CInt(vPos(19))
-            vTrad(19) = vTrad(19)
             vTrad(19) = FormatNumber(vTrad(19), 0)
             vInfo(19) = ("FLASH CODE NUMBER")
 
             ' Field 20 packs three sub-fields at fixed offsets: 2 bits at Pos, 2 bits at Pos+2 and
             ' 1 bit at Pos+4. Pos is advanced only once, after all three, so vPos(20) must be at
             ' least 5.
-            Dim binary2 As String = BitToInt(strBit, Pos, 2)
-            vTrad(20) = "Racon status=" & binary2 & ", "
+            Dim strValor As String = BitToInt(strBit, Pos, 2)
+            vTrad(20) = "Racon status=" & strValor & ", "
             vInfo(20) = "Racon status="
-            If binary2 = 0 Then
+            If strValor = 0 Then
                 vInfo(20) = vInfo(20) & "no RACON installed, "
             End If
-            If binary2 = 1 Then
+            If strValor = 1 Then
                 vInfo(20) = vInfo(20) & "RACON Not monitored, "
             End If
-            If binary2 = 2 Then
+            If strValor = 2 Then
                 vInfo(20) = vInfo(20) & "RACON operational, "
             End If
-            If binary2 = 3 Then
+            If strValor = 3 Then
                 vInfo(20) = vInfo(20) & "RACON Error, "
             End If
 
-            binary2 = BitToInt(strBit, Pos + 2, 2)
-            vTrad(20) = vTrad(20) & "Light status=" & binary2 & ", "
+            strValor = BitToInt(strBit, Pos + 2, 2)
+            vTrad(20) = vTrad(20) & "Light status=" & strValor & ", "
             vInfo(20) = vInfo(20) & "Light status="
-            If binary2 = 0 Then
+            If strValor = 0 Then
                 vInfo(20) = vInfo(20) & "no light or no monitoring, "
             End If
-            If binary2 = 1 Then
+            If strValor = 1 Then
                 vInfo(20) = vInfo(20) & "Light ON, "
             End If
-            If binary2 = 2 Then
+            If strValor = 2 Then
                 vInfo(20) = vInfo(20) & "Light OFF, "
             End If
-            If binary2 = 3 Then
+            If strValor = 3 Then
                 vInfo(20) = vInfo(20) & "Light ERROR, "
             End If
 
 
-            binary2 = BitToInt(strBit, Pos + 4, 1)
-            vTrad(20) = vTrad(20) & ("Health status=" & binary2) & ""
+            strValor = BitToInt(strBit, Pos + 4, 1)
+            vTrad(20) = vTrad(20) & ("Health status=" & strValor) & ""
             vInfo(20) = vInfo(20) & ("Health status=")
-            If binary2 = 0 Then
+            If strValor = 0 Then
                 vInfo(20) = vInfo(20) & ("Good Health")
             End If
-            If binary2 = 1 Then
+            If strValor = 1 Then
                 vInfo(20) = vInfo(20) & ("Alarm")
             End If
             ' The skip uses the declared width, not the 5 bits read, so any extra bits in the
@@ -229,39 +228,39 @@ Partial Module ModTramaAIS
 
             ' Field 22 has sub-fields at offsets 0 (2 bits), 2 (1 bit) and 3 (1 bit) from Pos, so
             ' vPos(22) must be at least 4.
-            binary2 = BitToInt(strBit, Pos, 2)
-            vTrad(22) = "Solar charge= " & binary2 & ", "
+            strValor = BitToInt(strBit, Pos, 2)
+            vTrad(22) = "Solar charge= " & strValor & ", "
             vInfo(22) = "Solar charge= "
-            If binary2 = 0 Then
+            If strValor = 0 Then
                 vInfo(22) = vInfo(22) & "Disable, "
             End If
-            If binary2 = 1 Then
+            If strValor = 1 Then
                 vInfo(22) = vInfo(22) & "Charging, "
             End If
-            If binary2 = 2 Then
+            If strValor = 2 Then
                 vInfo(22) = vInfo(22) & "Charging  End, "
             End If
-            If binary2 = 3 Then
+            If strValor = 3 Then
                 vInfo(22) = vInfo(22) & "No Charging, "
             End If
 
-            binary2 = BitToInt(strBit, Pos + 2, 1)
-            vTrad(22) = vTrad(22) & ("Night/day by remote control not  by Photocell=" & binary2 & ", ")
+            strValor = BitToInt(strBit, Pos + 2, 1)
+            vTrad(22) = vTrad(22) & ("Night/day by remote control not  by Photocell=" & strValor & ", ")
             vInfo(22) = vInfo(22) & ("Night/day by remote control not  by Photocell=")
-            If binary2 = 0 Then
+            If strValor = 0 Then
                 vInfo(22) = vInfo(22) & ("Normal, ")
             End If
-            If binary2 = 1 Then
+            If strValor = 1 Then
                 vInfo(22) = vInfo(22) & ("Forced, ")
             End If
 
-            binary2 = BitToInt(strBit, Pos + 3, 1)
-            vTrad(22) = vTrad(22) & ("Night mode=") & binary2 & ""
+            strValor = BitToInt(strBit, Pos + 3, 1)
+            vTrad(22) = vTrad(22) & ("Night mode=") & strValor & ""
             vInfo(22) = vInfo(22) & ("Night mode=")
-            If binary2 = 0 Then
+            If strValor = 0 Then
                 vInfo(22) = vInfo(22) & ("Day")
             End If
-            If binary2 = 1 Then
+            If strValor = 1 Then
                 vInfo(22) = vInfo(22) & ("Night")
             End If
             Pos += CInt(vPos(22))
@@ -288,22 +287,22 @@ Partial Module ModTramaAIS
             '01- In charge 
             '10- Charging finished 
             '11- Without charge
-            binary2 = BitToInt(strBit, Pos, CInt(vPos(26)))
+            strValor = BitToInt(strBit, Pos, CInt(vPos(26)))
             Pos += CInt(vPos(26))
             ' Pos is already past this field here. The four texts below cover only the values 0 to
             ' 3 that a 2-bit field can hold.
-            vTrad(26) = "Smartbank solar charge= " & binary2 & ", "
+            vTrad(26) = "Smartbank solar charge= " & strValor & ", "
             vInfo(26) = "Smartbank solar charge= "
-            If binary2 = 0 Then
+            If strValor = 0 Then
                 vInfo(26) = vInfo(26) & "Disable, "
             End If
-            If binary2 = 1 Then
+            If strValor = 1 Then
                 vInfo(26) = vInfo(26) & "In charge, "
             End If
-            If binary2 = 2 Then
+            If strValor = 2 Then
                 vInfo(26) = vInfo(26) & "Charging finished, "
             End If
-            If binary2 = 3 Then
+            If strValor = 3 Then
                 vInfo(26) = vInfo(26) & "Without charge, "
             End If
 
@@ -379,10 +378,10 @@ Partial Module ModTramaAIS
                 vOk(k) = True
             Next
 
-            Incluir_Nombre(vTextosOut, vTrad, vInfo, vTrad(2), 3, Nothing)
-            Procesar_Trama_NMEA(strNMEA, vTextosOut, vTrad, vInfo, strBit.Length)
+            Incluir_Nombre(vTextos, vTrad, vInfo, vTrad(2), 3, Nothing)
+            Procesar_Trama_NMEA(strNMEA, vTextos, vTrad, vInfo, strBit.Length)
 
-            Abrir_Ventana_Detalles(nFila, vTextosOut, vTrad, vInfo, vOk, AbrirVentana, strTipoMensaje, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, vTrad, vInfo, vOk, AbrirVentana, strTipoMensaje, False)
         Catch ex As Exception
             If AbrirVentana Then
                 ' With the window requested the function returns "", so the caller sees no error

@@ -8,7 +8,6 @@ Partial Module ModTramaAIS
     Private Function ProcesarTrama_MSG_06_TELSAREX_DAC1_FI50_SID4(ByVal nFila As Integer, ByVal Tipo As Integer, ByVal strNMEA As String, ByVal strBit As String, ByVal vTextosIn() As String, ByVal vPos() As String, ByVal AbrirVentana As Boolean) As String
 
         Try
-            Dim n As Integer = strBit.Length
             Dim nBits As Integer = 402
             ' Padding to 402 bits lets a short payload still decode every field: the missing
             ' trailing bits read as zeros instead of throwing on Substring.
@@ -89,7 +88,7 @@ Partial Module ModTramaAIS
             Dim aux = 0.0
             ' The formatted position text goes to the meaning column, and the numeric degrees come
             ' back through aux for the sentinel test below.
-            vSignificado(12) = BitToPoscion(strBit, nIni, vPos(12), False, aux, 4)
+            vSignificado(12) = BitToPosicion(strBit, nIni, vPos(12), False, aux, 4)
             nIni += vPos(12)
             vValor(12) = aux
 
@@ -98,7 +97,7 @@ Partial Module ModTramaAIS
 
             'Transmitter Latitude
             aux = 0.0
-            vSignificado(13) = BitToPoscion(strBit, nIni, vPos(13), True, aux, 4)
+            vSignificado(13) = BitToPosicion(strBit, nIni, vPos(13), True, aux, 4)
             nIni += vPos(13)
             vValor(13) = aux
 
@@ -185,12 +184,10 @@ Partial Module ModTramaAIS
 
             vValor(29) = BitToInt(strBit, nIni, vPos(29))
             nIni += vPos(29)
-            vValor(29) = vValor(29)
             vSignificado(29) = "FLASH CODE NUMBER"
 
             vValor(30) = BitToInt(strBit, nIni, vPos(30))
             nIni += vPos(30)
-            vValor(30) = vValor(30)
             vSignificado(30) = "Range in Nautical milles"
 
 
@@ -253,10 +250,6 @@ Partial Module ModTramaAIS
 
             vValor(33) = strBit.Substring(nIni, vPos(33))
             vSignificado(33) = ""
-
-            Dim auxRes As Double = strBit.Substring(nIni + 0, 1)
-            Dim auxInput2 As Double = strBit.Substring(nIni + 1, 1)
-            Dim auxInput1 As Double = strBit.Substring(nIni + 2, 1)
 
             ' Each mode flag is tested at its own offset inside field 33, and nIni moves past the
             ' field only after all of them. The character "1" is compared with the number 1
@@ -351,8 +344,7 @@ Partial Module ModTramaAIS
 
 
             ' The zero-padded identifier is used as the name key.
-            Dim strNombre As String = vValor(2)
-            Incluir_Nombre(vTextos, vValor, vSignificado, strNombre, 3, Nothing)
+            Incluir_Nombre(vTextos, vValor, vSignificado, vValor(2), 3, Nothing)
             ' strBit.Length is the padded length, so it is never less than 402.
             Procesar_Trama_NMEA(strNMEA, vTextos, vValor, vSignificado, strBit.Length)
             Abrir_Ventana_Detalles(nFila, vTextos, vValor, vSignificado, vAplicar, AbrirVentana, CabeceraVentana, False)

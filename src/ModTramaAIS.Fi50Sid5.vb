@@ -21,7 +21,6 @@ Partial Module ModTramaAIS
         ' only when AbrirVentana is False.
         Try
 
-            Dim nLenBit As Integer = strBit.Length
             Dim nMaxBits As Integer = 357
             ' Zero padding to 357 bits keeps Substring and BitToInt inside the string when a short
             ' sentence arrives. Fields past the received data then decode as raw 0. For example, a
@@ -99,7 +98,7 @@ Partial Module ModTramaAIS
             Dim dPosicion As Double = 0
 
             'Longitud sin desviación longitud de 181 ° (= no disponible = predeterminado)
-            vDetalle(10) = BitToPoscion(strBit, nIniPos, vPos(10), False, dPosicion, 4)
+            vDetalle(10) = BitToPosicion(strBit, nIniPos, vPos(10), False, dPosicion, 4)
             nIniPos = nIniPos + vPos(10)
             vValor(10) = dPosicion
             ' ±181 is the not-available marker. It replaces the normal description and leaves the
@@ -109,7 +108,7 @@ Partial Module ModTramaAIS
 
             'latitud sin desviación de rango entre 91 ° (no disponible = predeterminado) 
             dPosicion = 0
-            vDetalle(11) = BitToPoscion(strBit, nIniPos, vPos(11), True, dPosicion, 4)
+            vDetalle(11) = BitToPosicion(strBit, nIniPos, vPos(11), True, dPosicion, 4)
             nIniPos = nIniPos + vPos(11)
             vValor(11) = dPosicion
             ' ±91 is the not-available marker for latitude.

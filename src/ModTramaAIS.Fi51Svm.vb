@@ -22,7 +22,7 @@ Partial Module ModTramaAIS
             ' failing past the end.
             strBit = strBit.PadRight(504, "0")
 
-            Dim NombreBarco As String = "MESSAGE 6 - SVM"
+            Dim strTitulo As String = "MESSAGE 6 - SVM"
 
             Dim vTextos = vTextosIn
 
@@ -49,7 +49,7 @@ Partial Module ModTramaAIS
             ' Kept as nine digits with leading zeros, e.g. 2570001 becomes "002570001", and passed
             ' to Incluir_Nombre below.
             Valores(I) = Valores(I).ToString.PadLeft(9, "0")
-            Dim CodigoEmparejado As String = Valores(I)
+            Dim strMMSI As String = Valores(I)
 
             I += 1 ' 3
             Valores(I) = BitToInt(strBit, Pos, vPos(I))
@@ -176,19 +176,19 @@ Partial Module ModTramaAIS
 
 
             I += 1 ' 16
-            Dim Lat As Double = 0
+            Dim dPosicion As Double = 0
 
-            ' Lat is reused for the longitude below; each value is copied into Valores right after
-            ' its call.
-            vComentario(I) = BitToPoscion(strBit, Pos, CInt(vPos(I)), False, Lat, 4)
+            ' dPosicion holds the longitude, then is reused for the latitude; each value is copied
+            ' into Valores right after its call.
+            vComentario(I) = BitToPosicion(strBit, Pos, CInt(vPos(I)), False, dPosicion, 4)
             Pos += vPos(I)
-            Valores(I) = CStr(Lat)
+            Valores(I) = CStr(dPosicion)
 
 
             I += 1
-            vComentario(I) = BitToPoscion(strBit, Pos, CInt(vPos(I)), True, Lat, 4)
+            vComentario(I) = BitToPosicion(strBit, Pos, CInt(vPos(I)), True, dPosicion, 4)
             Pos += vPos(I)
-            Valores(I) = CStr(Lat)
+            Valores(I) = CStr(dPosicion)
 
             I += 1 ' 18
             Valores(I) = BitToInt(strBit, Pos, vPos(I))
@@ -314,14 +314,14 @@ Partial Module ModTramaAIS
             I += 1 : Valores(I) = BitToInt(strBit, Pos, vPos(I))
             Pos += vPos(I)
 
-            Dim v = New String() {"Undefined (default)", "GPS", "GLONASS", "combined GPS/GLONASS",
-                                  "Loran-C", "Chayka", "integrated navigation system", "surveyed",
-                                  "Galileo", "not used", "not used", "not used", "not used",
-                                  "not used", "not used", "internal GNSS"}
+            Dim vTipoDispositivo = New String() {"Undefined (default)", "GPS", "GLONASS", "combined GPS/GLONASS",
+                                                 "Loran-C", "Chayka", "integrated navigation system", "surveyed",
+                                                 "Galileo", "not used", "not used", "not used", "not used",
+                                                 "not used", "not used", "internal GNSS"}
 
             ' The guard keeps the index inside the 16-entry table; larger values leave the comment
             ' empty.
-            If Valores(I) <= 15 Then vComentario(I) = v(CInt(Valores(I)))
+            If Valores(I) <= 15 Then vComentario(I) = vTipoDispositivo(CInt(Valores(I)))
 
             I += 1
             Valores(I) = BitToText(strBit, Pos, vPos(I))
@@ -353,7 +353,7 @@ Partial Module ModTramaAIS
             ' When Incluir_Nombre returns True, every header position is one higher. The positions
             ' ascend and each one counts the rows inserted before it. Adding or removing a decoded
             ' field ahead of a header means moving that position and all later ones.
-            If Incluir_Nombre(vTextos, Valores, vComentario, CodigoEmparejado, 3, vResaltado) Then
+            If Incluir_Nombre(vTextos, Valores, vComentario, strMMSI, 3, vResaltado) Then
                 Insertar_Fila(vTextos, Valores, vComentario, "ID msg", IdMsgEmparejado, "", 10)
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 6-MSM ", "--------------", "", 11)
                 Insertar_Fila(vTextos, Valores, vComentario, " PARTE MSG 18 ", "--------------", "", 17)
@@ -369,7 +369,7 @@ Partial Module ModTramaAIS
 
             ' Gets the padded length, so it is never below 504.
             Procesar_Trama_NMEA(strNMEA, vTextos, Valores, vComentario, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, Valores, vComentario, vResaltado, AbrirVentana, NombreBarco, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, Valores, vComentario, vResaltado, AbrirVentana, strTitulo, False)
 
             Return ""
 

@@ -19,7 +19,7 @@ Partial Module ModTramaAIS
             Dim vTextos() As String = vTextosIn
             Dim vValor(vPos.Length - 1) As String
             Dim vDato(vPos.Length - 1) As String
-            Dim vBin(vPos.Length - 1) As Boolean
+            Dim vResaltado(vPos.Length - 1) As Boolean
             Dim nPos As Integer = 0
 
             vValor(0) = BitToInt(strBit, nPos, vPos(0))
@@ -95,13 +95,13 @@ Partial Module ModTramaAIS
 
             ' Establece el comportamiento de cada elemento
             Dim i As Integer
-            For i = 0 To vBin.Length - 1
-                vBin(i) = True
+            For i = 0 To vResaltado.Length - 1
+                vResaltado(i) = True
             Next i
 
             Incluir_Nombre(vTextos, vValor, vDato, vValor(2), 3, Nothing)
             Procesar_Trama_NMEA(strNMEA, vTextos, vValor, vDato, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, vValor, vDato, vBin, AbrirVentana, strTitulo, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, vValor, vDato, vResaltado, AbrirVentana, strTitulo, False)
 
             ' An empty string means the message was decoded and shown.
             Return ""

@@ -17,7 +17,7 @@ Partial Module ModTramaAIS
             Dim j As Integer = 0
 
             ' VARIABLES ESPECIFICAS 
-            Dim posAupx As Double
+            Dim dblCoordenada As Double
             Dim Visibilidad As Integer
 
             ' DECODIFICAR TRAMA
@@ -77,20 +77,20 @@ Partial Module ModTramaAIS
                 'LONGITUD	'16 = 2(D3-D4)
 
                 ' Posición A3		25		 arc-min (0.1 = 1/10 000) resolution. A3' = 181° * 60' * 10000 /min (N/S = 91° * 60' * 10000 /min
-                strTexto(j) = BitToPoscion(strBit, pos, vPos(j), False, posAupx, 3)
+                strTexto(j) = BitToPosicion(strBit, pos, vPos(j), False, dblCoordenada, 3)
                 pos = pos + vPos(j)
-                strVal(j) = posAupx
+                strVal(j) = dblCoordenada
                 ' The "not available" check is done on the converted degrees, so ±181 is matched
-                ' after BitToPoscion, not on the raw bits.
+                ' after BitToPosicion, not on the raw bits.
                 strTexto(j) = IIf(strVal(j) = 181 Or strVal(j) = -181, " 181 = Not available (default)", strTexto(j))
                 vMostrar(j) = IIf(strVal(j) = 181 Or strVal(j) = -181, False, True)
                 j = j + 1
 
                 ' Posición A4		24		 arc-min (0.1 = 1/10 000) resolution. A3' = 181° * 60' * 10000 /min (N/S = 91° * 60' * 10000 /min
-                posAupx = 0
-                strTexto(j) = BitToPoscion(strBit, pos, vPos(j), True, posAupx, 3)
+                dblCoordenada = 0
+                strTexto(j) = BitToPosicion(strBit, pos, vPos(j), True, dblCoordenada, 3)
                 pos = pos + vPos(j)
-                strVal(j) = posAupx
+                strVal(j) = dblCoordenada
                 strTexto(j) = IIf(strVal(j) = 91 Or strVal(j) = -91, "   91 = Not available (default)", strTexto(j))
                 vMostrar(j) = IIf(strVal(j) = 91 Or strVal(j) = -91, False, True)
                 j = j + 1
@@ -105,17 +105,17 @@ Partial Module ModTramaAIS
             Else
 
                 ' Posición A3		28		 arc-min (0.1 = 1/10 000) resolution. A3' = 181° * 60' * 10000 /min (N/S = 91° * 60' * 10000 /min
-                posAupx = 0
-                strTexto(j) = BitToPoscion(strBit, pos, vPos(j), True, posAupx, 3)
+                dblCoordenada = 0
+                strTexto(j) = BitToPosicion(strBit, pos, vPos(j), True, dblCoordenada, 3)
                 pos = pos + vPos(j)
-                strVal(j) = posAupx
+                strVal(j) = dblCoordenada
                 strTexto(j) = IIf(strVal(j) = 91 Or strVal(j) = -91, "   91 = Not available (default)", strTexto(j))
                 vMostrar(j) = IIf(strVal(j) = 91 Or strVal(j) = -91, False, True)
                 j = j + 1
                 ' Posición A4		27		 arc-min (0.1 = 1/10 000) resolution. A3' = 181° * 60' * 10000 /min (N/S = 91° * 60' * 10000 /min
-                strTexto(j) = BitToPoscion(strBit, pos, vPos(j), False, posAupx, 3)
+                strTexto(j) = BitToPosicion(strBit, pos, vPos(j), False, dblCoordenada, 3)
                 pos = pos + vPos(j)
-                strVal(j) = posAupx
+                strVal(j) = dblCoordenada
                 strTexto(j) = IIf(strVal(j) = 181 Or strVal(j) = -181, " 181 = Not available (default)", strTexto(j))
                 vMostrar(j) = IIf(strVal(j) = 181 Or strVal(j) = -181, False, True)
                 j = j + 1
@@ -191,7 +191,7 @@ Partial Module ModTramaAIS
             strVal(j) = BitToInt_Signo(strBit, pos, vPos(j))
             pos = pos + vPos(j)
             vMostrar(j) = IIf(strVal(j) = 501, False, True)
-            ' Codes of 501 and above are left unscaled, but only exactly 501 is hidden.
+            ' Codes of 501 and above are shown as 501, but only exactly 501 is hidden.
             strVal(j) = IIf(Not strVal(j) >= 501, Format((strVal(j) / 10), "#0.0"), 501)
             strTexto(j) = "degree(s) Celsius  -  501 = N/A (default)"
             j = j + 1
@@ -430,13 +430,12 @@ Partial Module ModTramaAIS
 
             ' Index 2 is the MMSI only because it is the third field decoded above. Reordering the
             ' first fields would break this.
-            Dim strMMSI As String = strVal(2)
-            Dim iIncluirNombre As Boolean = Incluir_Nombre(vTextos, strVal, strTexto, strMMSI, 3, vMostrar)
+            Dim ExisteNombre As Boolean = Incluir_Nombre(vTextos, strVal, strTexto, strVal(2), 3, vMostrar)
 
             Procesar_Trama_NMEA(strNMEA, vTextos, strVal, strTexto, strBit.Length)
 
             ' ABRIR VENTANA DE LECTURA DE TRAMA
-            Abrir_Ventana_Detalles(nFila, vTextos, strVal, strTexto, vMostrar, AbrirVentana, titulo, iIncluirNombre)
+            Abrir_Ventana_Detalles(nFila, vTextos, strVal, strTexto, vMostrar, AbrirVentana, titulo, ExisteNombre)
 
             ' An empty string means success. On failure with a window, the message is shown in a
             ' dialog and an empty string is still returned. Without a window, the message text is

@@ -8,7 +8,7 @@ Partial Module ModTramaAIS
             Dim vTextos() As String = vTextosIn
             Dim vValores(vPos.Length - 1) As String
             Dim vUnidades(vPos.Length - 1) As String
-            Dim vInclSub(vPos.Length - 1) As Boolean
+            Dim vResaltado(vPos.Length - 1) As Boolean
             Dim PosAIS As Integer = 0
 
             '#1 Type 1 - 6 
@@ -47,16 +47,14 @@ Partial Module ModTramaAIS
             vValores(7) = BitToText(strBit, PosAIS, -1)
             vValores(7) = vValores(7).Replace("@", "")
 
-            For i As Integer = 0 To vInclSub.Length - 1
-                vInclSub(i) = True
+            For i As Integer = 0 To vResaltado.Length - 1
+                vResaltado(i) = True
             Next
 
-            Dim partes As String
-            partes = vValores(2)
-            Incluir_Nombre(vTextos, vValores, vUnidades, partes, 3, Nothing)
+            Incluir_Nombre(vTextos, vValores, vUnidades, vValores(2), 3, Nothing)
 
             Procesar_Trama_NMEA(strNMEA, vTextos, vValores, vUnidades, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vInclSub, AbrirVentana, nombreMensaje, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vResaltado, AbrirVentana, nombreMensaje, False)
 
             ProcesarTrama_MSG_12 = ""
 
@@ -80,13 +78,13 @@ Partial Module ModTramaAIS
             Dim vTextos() As String = vTextosIn
             Dim vValores(vPos.Length - 1) As String
             Dim vUnidades(vPos.Length - 1) As String
-            Dim vInclSub(vPos.Length - 1) As Boolean
+            Dim vResaltado(vPos.Length - 1) As Boolean
 
 
             ReDim Preserve vTextos(100)
             ReDim Preserve vValores(100)
             ReDim Preserve vUnidades(100)
-            ReDim Preserve vInclSub(100)
+            ReDim Preserve vResaltado(100)
 
             Dim PosAIS As Integer = 0
 
@@ -165,14 +163,14 @@ Partial Module ModTramaAIS
 
             vValores(iBodyText) = "HEX"
             vUnidades(iBodyText) = ""
-            Dim HeXPos As Integer
-            HeXPos = iBodyText
+            Dim HexPos As Integer
+            HexPos = iBodyText
             iBodyText = iBodyText + 1
 
             vValores(iBodyText) = "DEC"
             vUnidades(iBodyText) = ""
-            Dim DeCPos As Integer
-            DeCPos = iBodyText
+            Dim DecPos As Integer
+            DecPos = iBodyText
             iBodyText = iBodyText + 1
 
 
@@ -185,8 +183,8 @@ Partial Module ModTramaAIS
                 Try
                     decChar = BitToInt(strBit, i, 8)
                     vUnidades(CharPos) = vUnidades(CharPos) & Chr(decChar) & " "
-                    vUnidades(HeXPos) = vUnidades(HeXPos) & Hex(decChar).ToString.PadLeft(2, "0") & " "
-                    vUnidades(DeCPos) = vUnidades(DeCPos) & decChar & " "
+                    vUnidades(HexPos) = vUnidades(HexPos) & Hex(decChar).ToString.PadLeft(2, "0") & " "
+                    vUnidades(DecPos) = vUnidades(DecPos) & decChar & " "
 
                     If xx < 9 Then
                         MSG06Array(xx) = decChar
@@ -206,22 +204,20 @@ Partial Module ModTramaAIS
 
                 vUnidades(iBodyText) = "IdTrama=" & MSG06Array(0) & ",   Id_Estación=" & (MSG06Array(1) * 256 + MSG06Array(2)) & ",   nPaq=" & (MSG06Array(3) * 256 + MSG06Array(4)) & ",   Fecha=" & FechabyTrama
             Else
-                iBodyText = DeCPos
+                iBodyText = DecPos
             End If
 
             ReDim Preserve vTextos(iBodyText)
             ReDim Preserve vValores(iBodyText)
             ReDim Preserve vUnidades(iBodyText)
-            ReDim Preserve vInclSub(iBodyText)
+            ReDim Preserve vResaltado(iBodyText)
 
-            For iVars = 0 To vInclSub.Length - 1 : vInclSub(iVars) = True : Next
+            For iVars = 0 To vResaltado.Length - 1 : vResaltado(iVars) = True : Next
 
-            Dim partes As String
-            partes = vValores(2)
-            Incluir_Nombre(vTextos, vValores, vUnidades, partes, 3, Nothing)
+            Incluir_Nombre(vTextos, vValores, vUnidades, vValores(2), 3, Nothing)
 
             Procesar_Trama_NMEA(strNMEA, vTextos, vValores, vUnidades, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vInclSub, AbrirVentana, nombreMensaje, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vResaltado, AbrirVentana, nombreMensaje, False)
 
             ProcesarTrama_MSG_06_MSM_DAC1_FI60 = ""
 

@@ -12,7 +12,7 @@ Partial Module ModTramaAIS
             Dim vTextos() As String = vTextosIn
             Dim vDatos(vPos.Length - 1) As String
             Dim vComentarios(vPos.Length - 1) As String
-            Dim lNOMBRE(vPos.Length - 1) As Boolean
+            Dim vResaltado(vPos.Length - 1) As Boolean
             Dim nIniBit As Integer = 0
             Dim nIni As Integer = 0
             '1 - Identifier
@@ -61,14 +61,14 @@ Partial Module ModTramaAIS
             '7 - Longitude
             Dim dValorLongitud As Double = 0
             dValorLongitud = 0
-            vComentarios(nIni) = BitToPoscion(strBit, nIniBit, CInt(vPos(nIni)), False, dValorLongitud, 4)
+            vComentarios(nIni) = BitToPosicion(strBit, nIniBit, CInt(vPos(nIni)), False, dValorLongitud, 4)
             nIniBit += CDbl(vPos(nIni))
             ' Longitude is copied into vDatos here because the same variable is reused for
             ' latitude next.
             vDatos(nIni) = CStr(dValorLongitud)
             nIni += 1
             '8 - Latitude
-            vComentarios(nIni) = BitToPoscion(strBit, nIniBit, CInt(vPos(nIni)), True, dValorLongitud, 4)
+            vComentarios(nIni) = BitToPosicion(strBit, nIniBit, CInt(vPos(nIni)), True, dValorLongitud, 4)
             nIniBit += CDbl(vPos(nIni))
             vDatos(nIni) = CStr(dValorLongitud)
             nIni += 1
@@ -152,14 +152,13 @@ Partial Module ModTramaAIS
             nIniBit += CDbl(vPos(nIni))
 
             '---------------------------------------------------------------
-            For nIni = 0 To lNOMBRE.Length - 1
-                lNOMBRE(nIni) = True
+            For nIni = 0 To vResaltado.Length - 1
+                vResaltado(nIni) = True
             Next
-            Dim MMSI As String = vDatos(2)
-            Dim Nombre As Boolean = Incluir_Nombre(vTextos, vDatos, vComentarios, MMSI, 3, lNOMBRE)
+            Dim ExisteNombre As Boolean = Incluir_Nombre(vTextos, vDatos, vComentarios, vDatos(2), 3, vResaltado)
             ' Passes the bit count, not the NMEA sentence length.
             Procesar_Trama_NMEA(strNMEA, vTextos, vDatos, vComentarios, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, vDatos, vComentarios, lNOMBRE, AbrirVentana, strCabecera, Nombre)
+            Abrir_Ventana_Detalles(nFila, vTextos, vDatos, vComentarios, vResaltado, AbrirVentana, strCabecera, ExisteNombre)
             Return ""
         Catch ex As Exception
             ' When the window is open, the error is shown in a message box and the function falls

@@ -10,13 +10,13 @@ Partial Module ModTramaAIS
         ' Any read past the end of strBit throws from Substring or the bit helpers and ends up in
         ' the handler below.
         Try
-            Dim tmptipo As String = "MESSAGE 21"
+            Dim strTitulo As String = "MESSAGE 21"
             ' This is the caller's array itself, so the label set for field 20 below also changes
             ' vTextosIn.
             Dim vTextos() As String = vTextosIn
             Dim vValores(vPos.Length - 1) As String
             Dim vUnidades(vPos.Length - 1) As String
-            Dim vFueraDeRango(vPos.Length - 1) As Boolean
+            Dim vResaltado(vPos.Length - 1) As Boolean
 
             Dim lon_acumulada As Integer = 0
 
@@ -51,12 +51,12 @@ Partial Module ModTramaAIS
             vUnidades(5) = IIf(vValores(5) = 0, "Low (> 10 m) (default)", "High (< 10 m; Differential Mode)")
 
             Dim dblCoordenada As Double = 0
-            vUnidades(6) = BitToPoscion(strBit, lon_acumulada, vPos(6), False, dblCoordenada, 4)
+            vUnidades(6) = BitToPosicion(strBit, lon_acumulada, vPos(6), False, dblCoordenada, 4)
             lon_acumulada = lon_acumulada + vPos(6)
             vValores(6) = dblCoordenada
 
             dblCoordenada = 0
-            vUnidades(7) = BitToPoscion(strBit, lon_acumulada, vPos(7), True, dblCoordenada, 4)
+            vUnidades(7) = BitToPosicion(strBit, lon_acumulada, vPos(7), True, dblCoordenada, 4)
             lon_acumulada = lon_acumulada + vPos(7)
             vValores(7) = dblCoordenada
 
@@ -184,12 +184,12 @@ Partial Module ModTramaAIS
             End If
 
             ' Every flag is set True; no per-field range test is made here.
-            For i As Integer = 0 To vFueraDeRango.Length - 1
-                vFueraDeRango(i) = True
+            For i As Integer = 0 To vResaltado.Length - 1
+                vResaltado(i) = True
             Next
 
             Procesar_Trama_NMEA(strNMEA, vTextos, vValores, vUnidades, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vFueraDeRango, AbrirVentana, tmptipo, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vResaltado, AbrirVentana, strTitulo, False)
 
             Return ""
         Catch ex As Exception
@@ -207,11 +207,11 @@ Partial Module ModTramaAIS
 
     Private Function ProcesarTrama_MSG_06_GLA_DAC235_DAC250_FI10(ByVal nFila As Integer, ByVal Tipo As Integer, ByVal strNMEA As String, ByVal strBit As String, ByVal vTextosIn() As String, ByVal vPos() As String, ByVal AbrirVentana As Boolean) As String
         Try
-            Dim tmptipo As String = "MESSAGE 6"
+            Dim strTitulo As String = "MESSAGE 6"
             Dim vTextos() As String = vTextosIn
             Dim vValores(vPos.Length - 1) As String
             Dim vUnidades(vPos.Length - 1) As String
-            Dim vFueraDeRango(vPos.Length - 1) As Boolean
+            Dim vResaltado(vPos.Length - 1) As Boolean
 
             Dim lon_acumulada As Integer = 0
 
@@ -323,8 +323,8 @@ Partial Module ModTramaAIS
             vValores(15) = BitToInt(strBit, lon_acumulada, vPos(15))
             lon_acumulada = lon_acumulada + vPos(15)
 
-            For i As Integer = 0 To vFueraDeRango.Length - 1
-                vFueraDeRango(i) = True
+            For i As Integer = 0 To vResaltado.Length - 1
+                vResaltado(i) = True
             Next
 
             ' This receives the identifier after it has been padded to 9 digits, so it must stay
@@ -333,7 +333,7 @@ Partial Module ModTramaAIS
 
             ' The total bit count is passed along with the decoded fields.
             Procesar_Trama_NMEA(strNMEA, vTextos, vValores, vUnidades, strBit.Length)
-            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vFueraDeRango, AbrirVentana, tmptipo, False)
+            Abrir_Ventana_Detalles(nFila, vTextos, vValores, vUnidades, vResaltado, AbrirVentana, strTitulo, False)
         Catch ex As Exception
             If AbrirVentana Then
                 MsgBox(ex.Message, MsgBoxStyle.Critical)

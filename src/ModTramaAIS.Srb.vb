@@ -144,8 +144,7 @@ Partial Module ModTramaAIS
                 vCommit(i) = True
             Next
 
-            Dim Nmrs As String = vField(2)
-            Incluir_Nombre(vTextos, vField, vText, Nmrs, 3, Nothing)
+            Incluir_Nombre(vTextos, vField, vText, vField(2), 3, Nothing)
 
             Procesar_Trama_NMEA(strNMEA, vTextos, vField, vText, strBit.Length)
 
@@ -274,8 +273,7 @@ Partial Module ModTramaAIS
             For i = 0 To vCommit.Length - 1
                 vCommit(i) = True
             Next
-            Dim Nmrs As String = vField(2)
-            Incluir_Nombre(vTextos, vField, vText, Nmrs, 3, Nothing)
+            Incluir_Nombre(vTextos, vField, vText, vField(2), 3, Nothing)
             Procesar_Trama_NMEA(strNMEA, vTextos, vField, vText, strBit.Length)
 
             Abrir_Ventana_Detalles(nFila, vTextos, vField, vText, vCommit, AbrirVentana, nombre, False)

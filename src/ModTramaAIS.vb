@@ -127,7 +127,7 @@ Partial Module ModTramaAIS
     ''' degrees through GradosOut. The first bit of the field is the sign bit; negative values are
     ''' two's complement.
     ''' </summary>
-    Private Function BitToPoscion(ByVal tramaBits As String,
+    Private Function BitToPosicion(ByVal tramaBits As String,
                              ByVal posicionIni As Integer,
                              ByVal longitud As Integer,
                              ByVal EsLatitud As Boolean,
@@ -143,7 +143,7 @@ Partial Module ModTramaAIS
             ' 600000, so a raw 630000 is 1.05° and returns "1° 3.0000' N".
             Constante = 60 * CInt("1" & "0".PadLeft(NumDecimales, "0"))
 
-            Dim EsNegativo As Boolean = IIf(CDbl(tramaBits.Substring(posicionIni, 1)) = 1, True, False)
+            Dim EsNegativo As Boolean = tramaBits.Substring(posicionIni, 1) = "1"
             If EsNegativo Then
 
                 Dim aux1 As String = tramaBits.Substring(posicionIni, longitud)
@@ -171,7 +171,7 @@ Partial Module ModTramaAIS
             If Not EsLatitud Then
                 Signo = "E"
                 If EsNegativo Then Signo = "W"
-            ElseIf EsLatitud Then
+            Else
                 Signo = "N"
                 If EsNegativo Then Signo = "S"
             End If
@@ -344,8 +344,8 @@ Partial Module ModTramaAIS
 
             ' For example, 168 bits gives "28 6-bit words" and 21 8-bit words. The 6-bit count is
             ' not rounded and can show a fraction.
-            vLista3(8) = CStr(tamBits) & " bits (" & (tamBits / 6) & " 6-bit words)"
-            vLista3(10) = CStr(tamBits) & " bits (" & Math.Ceiling(tamBits / 8) & " 8-bit words)"
+            vLista3(8) = tamBits & " bits (" & (tamBits / 6) & " 6-bit words)"
+            vLista3(10) = tamBits & " bits (" & Math.Ceiling(tamBits / 8) & " 8-bit words)"
 
             ' Every list drops its element 0 here. Column 2 therefore loses its local-time entry,
             ' and its new element 0 is UTC.
@@ -362,7 +362,7 @@ Partial Module ModTramaAIS
         End Try
     End Sub
 
-    Private Sub Abrir_Ventana_Detalles(ByVal nFila As Integer, ByVal col1() As String, ByVal col2() As String, ByVal col3() As String, ByVal Resaltar() As Boolean, ByVal AbrirVentana As Boolean, ByVal TituloVentana As String, Optional ByVal ExisteNombreEnMensaje8 As Boolean = False)
+    Private Sub Abrir_Ventana_Detalles(ByVal nFila As Integer, ByVal col1() As String, ByVal col2() As String, ByVal col3() As String, ByVal Resaltar() As Boolean, ByVal AbrirVentana As Boolean, ByVal TituloVentana As String, Optional ByVal ExisteNombre As Boolean = False)
         Try
 
 
@@ -388,7 +388,7 @@ Partial Module ModTramaAIS
                     frmInfoTramaAux.mvarCol2 = col2
                     frmInfoTramaAux.mvarCol3 = col3
                     frmInfoTramaAux.mvarResaltado = Resaltar
-                    frmInfoTramaAux.mvarExisteNombreEnMensaje8 = ExisteNombreEnMensaje8
+                    frmInfoTramaAux.mvarExisteNombre = ExisteNombre
 
                     frmInfoTramaAux.Actualizar_Informacion_Formulario()
                     frmInfoTramaAux.dgvInfoTrama.ClearSelection()
@@ -414,7 +414,7 @@ Partial Module ModTramaAIS
                     frmInfo.mvarCol3 = col3
                     frmInfo.mvarResaltado = Resaltar
                     frmInfo.dgvInfoTrama.ClearSelection()
-                    frmInfo.mvarExisteNombreEnMensaje8 = ExisteNombreEnMensaje8
+                    frmInfo.mvarExisteNombre = ExisteNombre
 
                     frmInfo.Show()
                     frmInfoTramaAux = frmInfo

@@ -32,7 +32,7 @@ Public Class frmInfoTrama
     ''' <summary>
     ''' True when Incluir_Nombre inserted a "Name" row and shifted mvarResaltado with it.
     ''' </summary>
-    Public mvarExisteNombreEnMensaje8 As Boolean = False
+    Public mvarExisteNombre As Boolean = False
 
     Public Sub New()
         InitializeComponent()
