@@ -27,7 +27,7 @@ Public Class clsCliente
     End Property
     Public Property IPDelHost() As String
         Get
-            IPDelHost = (m_IPDelHost)
+            IPDelHost = m_IPDelHost
         End Get
         Set(ByVal Valor As String)
             m_IPDelHost = Valor
@@ -45,7 +45,7 @@ Public Class clsCliente
 
     Public Property TimeoutComunicaciones As Integer
         Get
-            Return (m_TimeoutComunicaciones)
+            Return m_TimeoutComunicaciones
         End Get
         Set(ByVal Valor As Integer)
             Me.m_TimeoutComunicaciones = Valor
@@ -54,7 +54,7 @@ Public Class clsCliente
 
     Public ReadOnly Property EstoyConectado() As Boolean
         Get
-            EstoyConectado = (m_EstoyConectado)
+            EstoyConectado = m_EstoyConectado
         End Get
     End Property
 
@@ -182,7 +182,7 @@ Public Class clsCliente
             Stm.Close()
             Stm.Dispose()
             m_EstoyConectado = False
-            Return (True)
+            Return True
         Catch ex As Exception
             Return False
         End Try
@@ -214,8 +214,7 @@ Public Class clsCliente
                     Exit Do
                 End If
 
-                Dim strDatos As String = BitConverter.ToString(InB)
-                Console.WriteLine(strDatos)
+                Console.WriteLine(BitConverter.ToString(InB))
                 If Leidos > 0 Then
                     'Se ha recibido un trozo
                     RaiseEvent DatosRecibidos(InB)

@@ -275,8 +275,8 @@ Public Class clsFiltroMMSI
             If datos.ContainsKey("Comodines") Then
                 Dim comodinesData = CType(datos("Comodines"), ArrayList)
                 For Each item In comodinesData
-                    Dim mmsi1 = Convert.ToString(item)
-                    AñadirComodinMMSI(mmsi1)
+                    Dim patron = Convert.ToString(item)
+                    AñadirComodinMMSI(patron)
                 Next
             End If
 

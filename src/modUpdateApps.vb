@@ -197,8 +197,7 @@ Module modUpdateApps
 
     Public Function DescargarFicheroWeb(ByVal URI As String, ByVal destino As String, ByVal overwrite As Boolean) As Boolean
         Try
-            Dim myUri As New Uri(URI)
-            My.Computer.Network.DownloadFile(myUri, destino, System.Net.CredentialCache.DefaultCredentials, True, 100000, overwrite)
+            My.Computer.Network.DownloadFile(New Uri(URI), destino, System.Net.CredentialCache.DefaultCredentials, True, 100000, overwrite)
             Return True
         Catch ex As Exception
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical)
