@@ -3,7 +3,7 @@ Imports System.Net
 Namespace BraviZa.Tests
 
 ''' <summary>
-''' Issue 6: the update check against an HttpListener on 127.0.0.1, and the download of the file
+''' The update check against an HttpListener on 127.0.0.1, and the download of the file
 ''' it names; the manual check's message boxes are read and closed by Ayudante.Mensajes.
 ''' </summary>
 Public Class ActualizacionesTests

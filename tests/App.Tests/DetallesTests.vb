@@ -4,7 +4,7 @@ Imports System.Reflection
 Namespace BraviZa.Tests
 
 ''' <summary>
-''' Issue 5: the details window and the export of a table.
+''' The details window and the export of a table.
 ''' </summary>
 Public Class DetallesTests
 
