@@ -59,6 +59,9 @@ Partial Class Form1
         Cerrar_Posibles_ConexionesAbiertas()
         Me.Dispose()
         Application.Exit()
+        ' Under Mono the frame loop's DoEvents can take the quit that Application.Exit posts,
+        ' leaving the process running with no window; End ends it.
+        End
     End Sub
 
     Private Sub btnMinimizar_Click(sender As Object, e As EventArgs) Handles btnMinimizar.Click
